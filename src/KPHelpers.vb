@@ -70,12 +70,12 @@ Module KPHelpers
 		Dim Index As Integer
 		Dim LibraryType As Integer = -1
 		If Type = "Serial" Or Type = "RS232" Then
-			Index = GetSerialLibraryIndex(Manufacturer, Model)
+			Index = LibraryHelpers.GetSerialLibraryIndex(Manufacturer, Model)
 			LibraryType = 1
 		ElseIf Type = "IR" Then
 			Return False
 		ElseIf Type = "Ethernet" Or Type = "IP" Then
-			Index = GetEthernetLibraryIndex(Manufacturer, Model)
+			Index = LibraryHelpers.GetEthernetLibraryIndex(Manufacturer, Model)
 			LibraryType = 2
 		End If
 		' Any other Type leaves LibraryType at -1 and ends at the CommandCount check.

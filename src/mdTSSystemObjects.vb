@@ -461,7 +461,7 @@ Module mdTSSystemObjects
                 RetStruct.Model = Mid(tStr, InStr(tStr, "|") + 1)
                 RetStruct.Port = Obj.ObjectSubValue
                 RetStruct.Protocol = Obj.ObjectSubType
-                RetStruct.LDEIndex = GetEthernetLibraryIndex(RetStruct.Manufacturer, RetStruct.Model)
+                RetStruct.LDEIndex = LibraryHelpers.GetEthernetLibraryIndex(RetStruct.Manufacturer, RetStruct.Model)
 
             Case &H22
                 'Timer
