@@ -138,8 +138,8 @@ Module Globals
         Dim Fields As New Dictionary(Of String, String)
         For Each Key As String In {"MANUFACTURER", "TYPE", "VERSION", "CODESET", "PROTOCOL", "PORT", "DEVICETYPE", "MODELS"}
             ' IR files have no PROTOCOL line and only Ethernet files have a PORT line.
-            If Key = "PROTOCOL" And Fields("TYPE") = "IR" Then Continue For
-            If Key = "PORT" And Fields("TYPE") <> "ETHERNET" Then Continue For
+            If Key = "PROTOCOL" AndAlso Fields("TYPE") = "IR" Then Continue For
+            If Key = "PORT" AndAlso Fields("TYPE") <> "ETHERNET" Then Continue For
             If Lines.Count = 0 OrElse Not Lines.Peek.StartsWith(Key & "=") Then Return ""
             Fields(Key) = Mid(Lines.Dequeue, Key.Length + 2)
         Next

@@ -44,7 +44,7 @@ Public Class frmGallery
             ' A Nothing proxy makes WebClient connect directly instead of using the system proxy
             ' settings.
             j.Proxy = Nothing
-            sRead = j.DownloadString("https://downloads.example/Graphics/GIndex.txt")
+            sRead = j.DownloadString(My.Settings.DownloadServer & "/Graphics/GIndex.txt")
 
             ' An empty response or any exception leaves the Available list empty and
             ' OnlineCollection unset.

@@ -868,12 +868,12 @@ Public Class frmMain
     ''' arrives in GotIndexFIle.
     ''' </summary>
     Sub BWStart(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
-        Dim filename As String = "https://downloads.example/SY_Index2.txt"
+        Dim filename As String = My.Settings.DownloadServer & "/SY_Index2.txt"
         Dim IndexClient As New WebClient
         ' Proxy = Nothing makes the request bypass any system proxy.
         IndexClient.Proxy = Nothing
         Try
-            If UseDevIndexFile Then filename = "https://downloads.example/Dev_Index.txt"
+            If UseDevIndexFile Then filename = My.Settings.DownloadServer & "/Dev_Index.txt"
             AddHandler IndexClient.DownloadStringCompleted, AddressOf GotIndexFIle
             IndexClient.DownloadStringAsync(New Uri(filename))
         Catch ex As Exception

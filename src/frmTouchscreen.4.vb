@@ -769,6 +769,35 @@ Partial Public Class frmTouchscreen
         End If
     End Sub
 
+    ''' <summary>
+    ''' Ends the press: a drag moves the selected objects by the offset of the pressed object from
+    ''' its stored centre to the one MouseMove showed in the position boxes, and an area drag
+    ''' selects what lies in the area. The page is then redrawn without the pressed look.
+    ''' </summary>
+    Private Sub Picture1_MouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Picture1.MouseUp
+        MouseIsDown = False
+        If e.Button <> Windows.Forms.MouseButtons.Left Then Exit Sub
+
+        If ObjectHasMoved Then
+            Dim Pressed As TSSelectedObjects = SelectedObjects.Find(Function(o) o.ObjectID = MouseDownOnObjectID)
+            MoveSelectedObjects(CInt(txtSelectedControlX.Text) - Pressed.X, CInt(txtSelectedControlY.Text) - Pressed.Y)
+        ElseIf SelectionAreaActive Then
+            SelectionAreaEndX = e.X / ScreenScaler
+            SelectionAreaEndY = e.Y / ScreenScaler
+            SelectObjects(SelectionAreaStartX, SelectionAreaStartY, SelectionAreaEndX, SelectionAreaEndY, (Control.ModifierKeys And (Keys.KeyCode Or Keys.Modifiers)) <> 0)
+        End If
+
+        MouseDownOnObjectID = -1
+        ObjectHasMoved = False
+        NewSelection = False
+        SelectionAreaActive = False
+        MoveImage = Nothing
+
+        Call DrawPage()
+        Call SetSelectedObjectProperties()
+        Call SetPageTreeview()
+    End Sub
+
     Private Sub Picture1_MouseLeave(sender As Object, e As System.EventArgs) Handles Picture1.MouseLeave
         If CMSObjectOpen = False Then
             lblMouseScreenPositionX.Text = ""

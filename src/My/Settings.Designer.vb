@@ -230,6 +230,18 @@ Namespace My
                 Me("WebCheckWarning") = value
             End Set
         End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://downloads.example")>  _
+        Public Property DownloadServer() As String
+            Get
+                Return CType(Me("DownloadServer"),String)
+            End Get
+            Set
+                Me("DownloadServer") = value
+            End Set
+        End Property
     End Class
 End Namespace
 

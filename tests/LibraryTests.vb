@@ -1,0 +1,61 @@
+Public Class LibraryTests
+
+    Private Shared Function MakeLibrary() As String
+        Dim Root As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(Path.Combine(Root, "Acme", "RS232"))
+        Directory.CreateDirectory(Path.Combine(Root, "Acme", "IR"))
+        Directory.CreateDirectory(Path.Combine(Root, "Beta", "Ethernet"))
+        File.WriteAllLines(Path.Combine(Root, "Acme", "RS232", "Amp.dsl"), {"MANUFACTURER=Acme", "TYPE=SERIAL", "VERSION=2", "CODESET=1",
+            "PROTOCOL=9600,n,8,1", "DEVICETYPE=Amplifier", "MODELS=A1,A2", "Power/On=0A01", "Power/Off=0A00", "ENDCODESET"})
+        File.WriteAllLines(Path.Combine(Root, "Acme", "IR", "Tv.dsl"), {"MANUFACTURER=Acme", "TYPE=IR", "VERSION=1", "CODESET=3",
+            "DEVICETYPE=TV", "MODELS=T1", "Power=0000 006D 0001 0000 0010 0020", "ENDCODESET"})
+        File.WriteAllLines(Path.Combine(Root, "Beta", "Ethernet", "Proj.dsl"), {"MANUFACTURER=Beta", "TYPE=ETHERNET", "VERSION=1", "CODESET=2",
+            "PROTOCOL=UDP", "PORT=4352", "DEVICETYPE=Projector", "MODELS=P1", "On=25 31 50 4F 57 52 20 31 0D", "ENDCODESET"})
+        Device_Suite.My.MySettings.Default.LibraryFilePath = Root
+        Return Root
+    End Function
+
+    <Fact>
+    Public Sub LibraryFolderLoadsIntoTheListsTheLibraryWindowReads()
+        Dim Root As String = MakeLibrary()
+        LibraryLoadData()
+
+        Assert.Single(LibDataSerial)
+        Assert.Equal(Root & "\Acme\RS232\Amp.dsl", LibDataSerial(0).Filename)
+        Assert.Equal({"9600", "n", "8", "1"}, LibDataSerial(0).Protocol)
+        Assert.Equal({"Power/On", "Power/Off"}, LibDataSerial(0).CommandNames)
+        Assert.Equal({"0A01", "0A00"}, LibDataSerial(0).CommandStrings)
+        Assert.Equal({"UDP", "4352"}, LibDataEthernet(0).Protocol)
+        Assert.Equal("3", LibDataIR(0).Codeset)
+        Assert.Equal("Acme", Library.SerialLib(0).Manufacturer)
+        Assert.Equal({"A1", "A2"}, Library.SerialLib(0).DevLib.Select(Function(d) d.Model))
+        Assert.Equal("TV", Library.IRLib(0).DevLib(0).DeviceType)
+        Assert.Equal("Beta", Library.EthernetLib(0).Manufacturer)
+        Assert.True(Device_Suite.My.MyProject.Forms.frmMain.OpenDriverToolStripMenuItem1.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub DriverSavedByTheLibraryWindowReloadsTheSame()
+        Dim Root As String = MakeLibrary()
+        LibraryLoadData()
+        Dim Before As structLibData = LibDataSerial(0)
+
+        Dim Window As New frmLibrary
+        Window.Show()
+        Window.cboProtocol.Text = "Serial"
+        Window.lstModels.SelectedItem = "A2"
+        File.Delete(Path.Combine(Root, "Acme", "RS232", "Amp.dsl"))
+        Window.SaveLibraryFile()
+        Window.Close()
+        LibraryLoadData()
+
+        Dim After As structLibData = LibDataSerial(0)
+        Assert.Equal(Before.Filename, After.Filename)
+        Assert.Equal(Before.Protocol, After.Protocol)
+        Assert.Equal(Before.Models, After.Models)
+        Assert.Equal(Before.CommandNames, After.CommandNames)
+        Assert.Equal(Before.CommandStrings, After.CommandStrings)
+        Assert.Equal(Before.Version, After.Version)
+    End Sub
+
+End Class
