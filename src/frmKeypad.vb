@@ -18,6 +18,7 @@ Public Class frmKeypad
     Private VolumeEntry() As Byte = {}
 
     Private KPFilename As String = ""
+    Private LabelEditing As Boolean
     Private UndoStack As New Stack(Of Byte())
     Private RedoStack As New Stack(Of Byte())
 
@@ -94,6 +95,7 @@ Public Class frmKeypad
 
     Private Sub lstButtons_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstButtons.SelectedIndexChanged
         If lstButtons.SelectedIndex < 0 Then Exit Sub
+        LabelEditing = False
         txtButtonLabel.Text = Labels(SelectedButton)
         DecodeScript()
     End Sub
@@ -109,9 +111,13 @@ Public Class frmKeypad
         frmMain.MainUndoRedoEnable()
     End Sub
 
-    Private Sub txtButtonLabel_Validated(sender As Object, e As EventArgs) Handles txtButtonLabel.Validated
+    ''' <summary>
+    ''' One undo step covers the whole label typed since the button was selected.
+    ''' </summary>
+    Private Sub txtButtonLabel_TextChanged(sender As Object, e As EventArgs) Handles txtButtonLabel.TextChanged
         If txtButtonLabel.Text = Labels(SelectedButton) Then Exit Sub
-        BeginEdit()
+        If Not LabelEditing Then BeginEdit()
+        LabelEditing = True
         Labels(SelectedButton) = txtButtonLabel.Text
         ShowButtons()
     End Sub
@@ -235,8 +241,10 @@ Public Class frmKeypad
     Private Function CommandBytes(CommandText As String) As Byte()
         Dim HexText As String = System.Text.RegularExpressions.Regex.Replace(CommandText, "[""']([^""']*)[""']", Function(m) ASCII2HexString(m.Groups(1).Value))
         Dim Checksum As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(HexText, "\[CS(\d+)\]")
-        HexText = HexText.Replace(Checksum.Value, "").Replace(" ", "")
-        If Checksum.Success Then CalculateChecksum(HexText, CInt(Checksum.Groups(1).Value))
+        If Checksum.Success Then
+            HexText = HexText.Replace(Checksum.Value, "").Replace(" ", "")
+            CalculateChecksum(HexText, CInt(Checksum.Groups(1).Value))
+        End If
         Return Hex2ByteArray(HexText)
     End Function
 

@@ -1,6 +1,6 @@
 Public Class LibraryTests
 
-    Private Shared Function MakeLibrary() As String
+    Friend Shared Function MakeLibrary() As String
         Dim Root As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(Path.Combine(Root, "Acme", "RS232"))
         Directory.CreateDirectory(Path.Combine(Root, "Acme", "IR"))
