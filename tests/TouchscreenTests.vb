@@ -1,0 +1,72 @@
+Imports System.Drawing
+Imports System.Reflection
+Imports System.Windows.Forms
+
+Public Class TouchscreenTests
+
+    Private Shared Function NewProjectWithButton(Model As String) As frmTouchscreen
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(Folder)
+        Using Up As New Bitmap(40, 40)
+            Graphics.FromImage(Up).Clear(Color.Red)
+            Up.Save(Path.Combine(Folder, "up.png"), Imaging.ImageFormat.Png)
+        End Using
+        Dim Touchscreen As New frmTouchscreen With {.TSModel = Model}
+        Touchscreen.Show()
+        Touchscreen.txtSelectedObjectName.Text = "B1"
+        Touchscreen.txtSelectedControlX.Text = "100"
+        Touchscreen.txtSelectedControlY.Text = "100"
+        Touchscreen.txtSelectedControlWidth.Text = "40"
+        Touchscreen.txtSelectedControlHeight.Text = "40"
+        Touchscreen.AddButtonToPage(1, Folder & "\up.png")
+        Return Touchscreen
+    End Function
+
+    <Fact>
+    Public Sub SavedProjectReopensWithItsPagesAndObjects()
+        Dim Touchscreen As frmTouchscreen = NewProjectWithButton("TS43")
+        Dim First As String = Path.GetTempFileName() & ".dsf"
+        Touchscreen.SaveData(First)
+
+        Dim Reopened As New frmTouchscreen With {.TSModel = GetProductText(202), .TSFilePath = First}
+        Reopened.Show()
+        Dim Second As String = Path.GetTempFileName() & ".dsf"
+        Reopened.SaveData(Second)
+
+        Assert.Equal("Page 1", Reopened.tvwPages.Nodes(0).Text)
+        Assert.Equal(File.ReadAllBytes(First), File.ReadAllBytes(Second))
+    End Sub
+
+    Private Shared Sub Mouse(Touchscreen As frmTouchscreen, Handler As String, Buttons As MouseButtons, X As Integer, Y As Integer)
+        Dim Scaler As Single = CSng(GetType(frmTouchscreen).GetField("ScreenScaler", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Touchscreen))
+        ' MouseMove reads the cursor itself.
+        Cursor.Position = Touchscreen.Picture1.PointToScreen(New Point(CInt(X * Scaler), CInt(Y * Scaler)))
+        GetType(Control).GetMethod(Handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Touchscreen.Picture1,
+            {New MouseEventArgs(Buttons, 1, CInt(X * Scaler), CInt(Y * Scaler), 0)})
+    End Sub
+
+    Private Shared Sub Click(Touchscreen As frmTouchscreen, X As Integer, Y As Integer)
+        Mouse(Touchscreen, "OnMouseDown", MouseButtons.Left, X, Y)
+        Mouse(Touchscreen, "OnMouseUp", MouseButtons.Left, X, Y)
+    End Sub
+
+    <Fact>
+    Public Sub DraggingAnObjectStoresItsNewPosition()
+        Dim Touchscreen As frmTouchscreen = NewProjectWithButton("TS24")
+        Mouse(Touchscreen, "OnMouseDown", MouseButtons.Left, 100, 100)
+        Mouse(Touchscreen, "OnMouseMove", MouseButtons.Left, 150, 130)
+        Mouse(Touchscreen, "OnMouseUp", MouseButtons.Left, 150, 130)
+
+        Click(Touchscreen, 100, 100)
+        Assert.Equal("", Touchscreen.txtSelectedControlX.Text)
+        Click(Touchscreen, 150, 130)
+        Assert.Equal(Touchscreen.txtSelectedControlX.Text, CStr(CInt(Touchscreen.txtSelectedControlX.Text)))
+        Assert.InRange(CInt(Touchscreen.txtSelectedControlX.Text), 140, 160)
+        Assert.InRange(CInt(Touchscreen.txtSelectedControlY.Text), 120, 140)
+
+        Mouse(Touchscreen, "OnMouseDown", MouseButtons.Left, 5, 5)
+        Mouse(Touchscreen, "OnMouseUp", MouseButtons.Left, 200, 200)
+        Assert.Equal("B1", Touchscreen.txtSelectedObjectName.Text)
+    End Sub
+
+End Class

@@ -1,0 +1,38 @@
+Imports System.Windows.Forms
+
+Public Class UpdateTests
+
+    <Fact>
+    Public Sub UpdateIndexFillsDownloadsUntilEnd()
+        Dim Server As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Dim Firmware As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(Server)
+        Directory.CreateDirectory(Firmware)
+        File.WriteAllText(Path.Combine(Server, "KP8V v1.20.bin"), "firmware")
+        Device_Suite.My.MySettings.Default.FirmwareFilePath = Firmware
+        FWDownload = Nothing
+
+        Dim Main As New frmMain
+        Main.GetUpdates("KP8V_REV=v1.20" & vbCrLf &
+                        "KP8V_FILE=" & New Uri(Path.Combine(Server, "KP8V v1.20.bin")).AbsoluteUri & vbCrLf &
+                        "DRIVERS_PROMPT=True" & vbCrLf &
+                        "DRIVERS_FILE=http://127.0.0.1/Drivers.zip" & vbCrLf &
+                        "END" & vbCrLf &
+                        "LATE_REV=v9" & vbCrLf)
+
+        Assert.Equal({"KP8V", "DRIVERS"}, FWDownload.Select(Function(d) d.Product))
+        Assert.Equal("v1.20", FWDownload(0).FW)
+        Assert.False(FWDownload(0).Prompt)
+        Assert.Equal("http://127.0.0.1/Drivers.zip", Main.DriverPackageURL)
+        Assert.True(Main.DriverManagerToolStripMenuItem.Enabled)
+        Dim Downloaded As String = Path.Combine(Firmware, "KP8V v1.20.bin")
+        Dim Waited As Integer = 0
+        Do Until File.Exists(Downloaded) OrElse Waited > 100
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+            Waited += 1
+        Loop
+        Assert.True(File.Exists(Downloaded))
+    End Sub
+
+End Class
