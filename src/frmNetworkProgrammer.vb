@@ -353,9 +353,10 @@ Public Class frmNetworkProgrammer
                 btnFirmwareUpdate.Visible = True
             End If
 
-            ' Spaces are removed before comparing, and the cell is only flagged when the device
+            ' Spaces are removed before comparing (a device added by IP or from a saved list has
+            ' neither version, read as ""), and the cell is only flagged when the device
             ' reported a web version.
-            If (ProgramList(n).LatestIPFW.Replace(" ", "") > ProgramList(n).IPFirmwareVersion.Replace(" ", "")) Then
+            If (Replace(ProgramList(n).LatestIPFW, " ", "") > Replace(ProgramList(n).IPFirmwareVersion, " ", "")) Then
                 ' Latest version is newer than current version
                 If ProgramList(n).IPFirmwareVersion <> "" Then
                     newitem.SubItems(4).ForeColor = Color.Red
