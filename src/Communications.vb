@@ -172,10 +172,10 @@ ClosePortEnd:
 
     Public Sub SerialRxHandler(sender As Object, e As System.EventArgs)
         Dim s As IO.Ports.SerialPort = CType(sender, IO.Ports.SerialPort)
-        ' The port number taken from the name is the index into SerialPortRxData, so names must be
-        ' "COM" followed by digits: "COM12" uses slot 12. This line sits outside the Try, so a
-        ' non-numeric suffix throws from the event handler.
-        Dim PortNumberIndex As Integer = CInt(Mid(s.PortName, 4))
+        ' The number that ends the port name is the index into SerialPortRxData: "COM12" uses slot
+        ' 12 and "/dev/ttyS0" slot 0. This line sits outside the Try, so a name that does not end
+        ' in digits throws from the event handler.
+        Dim PortNumberIndex As Integer = CInt(System.Text.RegularExpressions.Regex.Match(s.PortName, "\d+$").Value)
         Try
             'check that the receive buffer is large enough, and if not, enlarge it
             If IsNothing(SerialPortRxData) Then ReDim SerialPortRxData(PortNumberIndex)
@@ -219,7 +219,7 @@ ClosePortEnd:
         'Sends TxString Serial port
         If ComPort.IsOpen = False Then Return False
         Try
-            Dim s As String = ComPort.ReadExisting 'flush the receive buffer
+            ComPort.DiscardInBuffer() 'flush the receive buffer
             ComPort.WriteTimeout = 500
             ComPort.Write(TxString)
             Return True
@@ -259,9 +259,9 @@ ClosePortEnd:
     Public Function GetSerialRx(Comport As IO.Ports.SerialPort, ByRef RxArray() As Byte, RxCount As Integer, Timeout As Integer) As Integer
         Dim TmrSerial As New Stopwatch
         TmrSerial.Start()
-        ' Same slot rule as SerialRxHandler: the digits after "COM" pick the receive buffer to
-        ' poll.
-        Dim i As Integer = CInt(Mid(Comport.PortName, 4))
+        ' Same slot rule as SerialRxHandler: the digits that end the port name pick the receive
+        ' buffer to poll.
+        Dim i As Integer = CInt(System.Text.RegularExpressions.Regex.Match(Comport.PortName, "\d+$").Value)
         Dim CharCount As Integer = 0
         Dim CharCountTime As Integer = 0
         While TmrSerial.ElapsedMilliseconds < Timeout
