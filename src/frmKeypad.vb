@@ -351,19 +351,22 @@ Public Class frmKeypad
     End Sub
 
     Public Sub DoUndo()
-        If UndoStack.Count = 0 Then Exit Sub
-        Dim Current() As Byte = {}
-        compile(Current)
-        RedoStack.Push(Current)
-        ReadImage(UndoStack.Pop)
+        StepHistory(UndoStack, RedoStack)
     End Sub
 
     Public Sub DoRedo()
-        If RedoStack.Count = 0 Then Exit Sub
+        StepHistory(RedoStack, UndoStack)
+    End Sub
+
+    ''' <summary>
+    ''' Restores the last state kept in Source and keeps the current one in Target.
+    ''' </summary>
+    Private Sub StepHistory(Source As Stack(Of Byte()), Target As Stack(Of Byte()))
+        If Source.Count = 0 Then Exit Sub
         Dim Current() As Byte = {}
         compile(Current)
-        UndoStack.Push(Current)
-        ReadImage(RedoStack.Pop)
+        Target.Push(Current)
+        ReadImage(Source.Pop)
     End Sub
 
 #End Region
