@@ -71,9 +71,10 @@ Public Class frmKeypad
             Labels(i) = ""
             Scripts(i) = New List(Of Byte())
         Next
-        Network = New frmNetworkSettings.structNetworkSettings With {.DHCP = True, .AutoDNS = True, .AutoPrivate = True,
-            .IP = {0, 0, 0, 0}, .Mask = {0, 0, 0, 0}, .Gateway = {0, 0, 0, 0}, .DNS1 = {0, 0, 0, 0}, .DNS2 = {0, 0, 0, 0},
-            .UUsername = "", .UPassword = "", .AUsername = "admin", .APassword = "admin"}
+        ' The same default network configuration as a new touchscreen project.
+        Dim Defaults As New clsTSSystem
+        Defaults.NewNetworkConfig()
+        Network = Defaults.NetworkSettings
         VolumeMode = 0
         VolumeEntry = {}
     End Sub
