@@ -797,7 +797,7 @@ Public Class frmMain
         FWTimer.Enabled = False
         CheckForUpdates()
 
-        LastWebCheckInt = DateDiff(DateInterval.Day, Now, My.Settings.LastWebCheck)
+        LastWebCheckInt = DateDiff(DateInterval.Day, My.Settings.LastWebCheck, Now)
         If LastWebCheckInt < 0 Then
             My.Settings.LastWebCheck = Now
             My.Settings.Save()

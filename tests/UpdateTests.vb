@@ -35,4 +35,18 @@ Public Class UpdateTests
         Assert.True(File.Exists(Downloaded))
     End Sub
 
+    <Fact>
+    Public Sub SavedSettingsAreReadBackAfterAReload()
+        ' A new profile (no user.config) and a new start: each New MySettings reads the file again.
+        For Each UserConfig As String In Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "user.config", SearchOption.AllDirectories)
+            If UserConfig.Contains("DeviceSuite.Tests") Then File.Delete(UserConfig)
+        Next
+        Dim Settings As New Device_Suite.My.MySettings
+        Settings.DownloadServer = "http://127.0.0.1:8000"
+        Settings.Save()
+        Settings = New Device_Suite.My.MySettings
+        Assert.Equal("http://127.0.0.1:8000", Settings.DownloadServer)
+        Assert.Equal("0", Settings.LibraryTop)
+    End Sub
+
 End Class
