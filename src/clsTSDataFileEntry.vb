@@ -148,8 +148,8 @@ Public Class clsTSDataFileEntry
             Return ReturnArray
         End Get
         Set(value As Byte())
-            ' Arrays of any other length are ignored and the header is left as it was.
-            If value.Length <> 4 Then
+            ' Nothing and arrays of any other length are ignored and the header is left as it was.
+            If IsNothing(value) OrElse value.Length <> 4 Then
                 Exit Property
             End If
             Header(2) = value(0)

@@ -147,8 +147,8 @@ Public Class frmNewGraphicObject
         If Not IO.File.Exists(ofd1.FileName) Then Exit Sub
 
         Dim FilePath As String = ofd1.FileName
-        Dim FileBasePath As String = Mid(FilePath, 1, InStrRev(FilePath, "\") - 1)
-        Dim FileName As String = FilePath.Replace(FileBasePath, "").Replace("\", "")
+        Dim FileBasePath As String = IO.Path.GetDirectoryName(FilePath)
+        Dim FileName As String = IO.Path.GetFileName(FilePath)
 
         ofd1.InitialDirectory = FileBasePath
 

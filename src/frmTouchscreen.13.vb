@@ -62,10 +62,10 @@ Partial Public Class frmTouchscreen
         ' is selected.
         If SelectedObjects.Count = Nothing Then
             '//No object selected, so save current display as image
-            IO.Directory.CreateDirectory(SavePath + "\" + ObjectName)
+            IO.Directory.CreateDirectory(SavePath + "/" + ObjectName)
             ' The snapshot is named from the screen size. For example, 800 by 480 gives
             ' "800x480.png" inside the new folder.
-            Picture1.Image.Save(SavePath + "\" + ObjectName + "\" + CStr(ScreenWidth) + "x" + CStr(ScreenHeight) + ".png", Imaging.ImageFormat.Png)
+            Picture1.Image.Save(SavePath + "/" + ObjectName + "/" + CStr(ScreenWidth) + "x" + CStr(ScreenHeight) + ".png", Imaging.ImageFormat.Png)
             Exit Sub
         End If
 
@@ -84,32 +84,32 @@ Partial Public Class frmTouchscreen
         Dim Properties As TSObjectProperties = GetObjectProperties(Object1)
 
         '//Now save object specific elements
-        SavePath = SavePath + "\" + ObjectName
+        SavePath = SavePath + "/" + ObjectName
         IO.Directory.CreateDirectory(SavePath)
 
         ' Types without a case, such as static and active text, get an empty folder.
         Select Case Object1.ObjectType
             Case ObjectTypeButton
                 '//Two state images
-                GetImage(Images, Properties.Image1ID).Save(SavePath + "\up.png", Imaging.ImageFormat.Png)
-                GetImage(Images, Properties.Image2ID).Save(SavePath + "\down.png", Imaging.ImageFormat.Png)
+                GetImage(Images, Properties.Image1ID).Save(SavePath + "/up.png", Imaging.ImageFormat.Png)
+                GetImage(Images, Properties.Image2ID).Save(SavePath + "/down.png", Imaging.ImageFormat.Png)
 
             Case ObjectTypeBargraph
                 '//Two state images
-                GetImage(Images, Properties.Image1ID).Save(SavePath + "\empty.png", Imaging.ImageFormat.Png)
-                GetImage(Images, Properties.Image2ID).Save(SavePath + "\full.png", Imaging.ImageFormat.Png)
+                GetImage(Images, Properties.Image1ID).Save(SavePath + "/empty.png", Imaging.ImageFormat.Png)
+                GetImage(Images, Properties.Image2ID).Save(SavePath + "/full.png", Imaging.ImageFormat.Png)
 
             Case ObjectTypeSlider
                 '//Handle and bar images
-                GetImage(Images, Properties.Image1ID).Save(SavePath + "\empty.png", Imaging.ImageFormat.Png)
-                GetImage(Images, Properties.Image2ID).Save(SavePath + "\full.png", Imaging.ImageFormat.Png)
+                GetImage(Images, Properties.Image1ID).Save(SavePath + "/empty.png", Imaging.ImageFormat.Png)
+                GetImage(Images, Properties.Image2ID).Save(SavePath + "/full.png", Imaging.ImageFormat.Png)
                 ' Only the slider writes a third image.
-                GetImage(Images, Properties.Image3ID).Save(SavePath + "\handle.png", Imaging.ImageFormat.Png)
+                GetImage(Images, Properties.Image3ID).Save(SavePath + "/handle.png", Imaging.ImageFormat.Png)
 
             Case ObjectTypeSwitch
                 '//Two state images
-                GetImage(Images, Properties.Image1ID).Save(SavePath + "\on.png", Imaging.ImageFormat.Png)
-                GetImage(Images, Properties.Image2ID).Save(SavePath + "\off.png", Imaging.ImageFormat.Png)
+                GetImage(Images, Properties.Image1ID).Save(SavePath + "/on.png", Imaging.ImageFormat.Png)
+                GetImage(Images, Properties.Image2ID).Save(SavePath + "/off.png", Imaging.ImageFormat.Png)
 
         End Select
 

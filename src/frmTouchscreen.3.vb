@@ -466,10 +466,10 @@ Partial Public Class frmTouchscreen
 		Dim Folder As String
 		Dim UpImageID As Integer = LoadImage(Images, UpImageFilename)
 		DownImageID = 0
-		Folder = Mid(UpImageFilename, 1, InStrRev(UpImageFilename, "\"))
+		Folder = Mid(UpImageFilename, 1, InStrRev(UpImageFilename.Replace("\", "/"), "/"))
 		Files = Directory.GetFiles(Folder)
 		For Each ImageFile As String In Files
-			If ImageFile.Contains("\down.") Then
+			If ImageFile.Replace("\", "/").Contains("/down.") Then
 				DownImageID = LoadImage(Images, ImageFile)
 				Exit For
 			End If

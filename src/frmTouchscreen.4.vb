@@ -191,11 +191,9 @@ Partial Public Class frmTouchscreen
             Dim filename As String = GetImageFilePath(Images, CurrentPage.BackgroundID)
 
             If filename <> "" Then
-                ' Shows the name of the folder that holds the image: "C:\img\sky\bg.png" becomes
-                ' "C:\img\sky" and then "sky". The path must contain a backslash, because Mid with
-                ' a length of -1 throws.
-                filename = Mid(filename, 1, InStrRev(filename, "\") - 1)
-                lblBackgroundImageName.Text = Mid(filename, InStrRev(filename, "\") + 1)
+                ' Shows the name of the folder that holds the image: "C:\img\sky\bg.png" gives
+                ' "sky". A path with no folder shows no name.
+                lblBackgroundImageName.Text = IO.Path.GetFileName(IO.Path.GetDirectoryName(filename.Replace("\", "/")))
             Else
                 lblBackgroundImageName.Text = "Error reading filename"
             End If

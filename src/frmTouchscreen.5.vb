@@ -313,11 +313,9 @@ Partial Public Class frmTouchscreen
                     Else
                         sFilePath = GetImageFilePath(Images, ObjectProperties.Image1ID)
                         ' The label shows the name of the folder that holds the image, not the
-                        ' file name. For "a\b\Red\on.bmp" the first Mid leaves "a\b\Red" and the
-                        ' second gives "Red". The path must contain a backslash, because Mid with
-                        ' a length of -1 raises an ArgumentException.
-                        sFilePath = Mid(sFilePath, 1, InStrRev(sFilePath, "\") - 1)
-                        lblObjectFilename.Text = Mid(sFilePath, InStrRev(sFilePath, "\") + 1)
+                        ' file name: "a\b\Red\on.bmp" gives "Red". An image with no folder in its
+                        ' path, such as text, shows no name.
+                        lblObjectFilename.Text = IO.Path.GetFileName(IO.Path.GetDirectoryName(Replace(sFilePath, "\", "/")))
                     End If
 
                     chkActiveObject.Checked = ObjectProperties.Active

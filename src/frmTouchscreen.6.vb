@@ -186,8 +186,8 @@ Partial Public Class frmTouchscreen
                 For Each FileItem As String In Files
                     ' Only files named "up.<ext>" match. Each button subfolder adds one thumbnail
                     ' per such file.
-                    If FileItem.Contains("\up.") Then
-                        Dim b As New Bitmap(FileItem)
+                    If FileItem.Replace("\", "/").Contains("/up.") Then
+                        Dim b As New Bitmap(FileItem.Replace("\", "/"))
                         Dim p As New PictureBox
                         p.Height = ThumbHeight
                         ' The thumbnail is 50 high and keeps the image's aspect: a 120x40 image
@@ -301,7 +301,7 @@ Partial Public Class frmTouchscreen
                 Next
                 If OffFileName <> "" And OnFileName <> "" Then
                     Dim p As New PictureBox
-                    Dim b As New Bitmap(OffFileName)
+                    Dim b As New Bitmap(OffFileName.Replace("\", "/"))
                     Dim ThumbHeight As Integer = 50
                     ' Only the DPI metadata changes. The pixel width and height stay as loaded.
                     b.SetResolution(96, 96)
@@ -334,7 +334,7 @@ Partial Public Class frmTouchscreen
                 Next
                 If OffFileName <> "" And OnFileName <> "" Then
                     Dim p As New PictureBox
-                    Dim b As New Bitmap(OffFileName)
+                    Dim b As New Bitmap(OffFileName.Replace("\", "/"))
                     Dim ThumbHeight As Integer = 50
                     b.SetResolution(96, 96)
                     p.Height = ThumbHeight
@@ -494,7 +494,7 @@ Partial Public Class frmTouchscreen
             Else
                 ' BG_ and BT_ names hold the full file path after the prefix, so the image is
                 ' reloaded from disk here.
-                Dim b As New Bitmap(Mid(p.Name, 4))
+                Dim b As New Bitmap(Mid(p.Name, 4).Replace("\", "/"))
                 Dim w As Integer = p.Width
                 Dim h As Integer = p.Height
                 If Mid(p.Name, 1, 2) = "BG" Then
@@ -509,8 +509,9 @@ Partial Public Class frmTouchscreen
                 DragImage = New Bitmap(b, w, h)
             End If
             ' With no argument, MakeTransparent takes the colour of the bottom-left pixel as the
-            ' transparent colour.
-            DragImage.MakeTransparent()
+            ' transparent colour. Mono matches that colour without its alpha, so a corner that is
+            ' already transparent (text) would also clear the black text: such an image is kept.
+            If DragImage.GetPixel(0, DragImage.Height - 1).A <> 0 Then DragImage.MakeTransparent()
             DragObj = p
             ClearSelectedObjectProperties()
             ' DoDragDrop does not return until the drop ends, so DragImage, DragObj and DragAlign

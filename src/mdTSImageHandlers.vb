@@ -206,15 +206,15 @@ NextSearch:
         'Combines the full bargraph image with the empty image to create an image
         'that looks like it is turned off.
 
-        Dim EmptyImage As New Bitmap(EmptyFilename)
+        Dim EmptyImage As New Bitmap(EmptyFilename.Replace("\", "/"))
         EmptyImage.SetResolution(96, 96)
-        Dim FullImage As New Bitmap(FullFilename)
+        Dim FullImage As New Bitmap(FullFilename.Replace("\", "/"))
         FullImage.SetResolution(96, 96)
 
         ' This 1x1 placeholder stands for no slider, and the other overload skips it by its width.
         Dim SliderImage As New Bitmap(1, 1)
         If SliderFilename <> "" Then
-            SliderImage = New Bitmap(SliderFilename)
+            SliderImage = New Bitmap(SliderFilename.Replace("\", "/"))
             SliderImage.SetResolution(96, 96)
         End If
 

@@ -69,4 +69,58 @@ Public Class TouchscreenTests
         Assert.Equal("B1", Touchscreen.txtSelectedObjectName.Text)
     End Sub
 
+    <Fact>
+    Public Sub ButtonFromTheToolboxKeepsItsDownImageAfterSaveAndReopen()
+        Dim Graphics As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Dim Round As String = Path.Combine(Graphics, "Buttons", "Blue", "Round")
+        Directory.CreateDirectory(Round)
+        For Each Name As String In {"up", "down"}
+            Using Image As New Bitmap(40, 40)
+                Image.Save(Path.Combine(Round, Name & ".png"), Imaging.ImageFormat.Png)
+            End Using
+        Next
+        Device_Suite.My.MySettings.Default.GraphicsFilePath = Graphics
+        Dim Touchscreen As New frmTouchscreen With {.TSModel = "TS43"}
+        Touchscreen.Show()
+        Touchscreen.ShowButtonsTab()
+        Touchscreen.txtSelectedObjectName.Text = "B1"
+        Touchscreen.txtSelectedControlX.Text = "100"
+        Touchscreen.txtSelectedControlY.Text = "100"
+        Touchscreen.txtSelectedControlWidth.Text = "40"
+        Touchscreen.txtSelectedControlHeight.Text = "40"
+        ' As Picture1_DragDrop does for a button thumbnail dropped on the page.
+        Touchscreen.AddButtonToPage(1, Mid(Touchscreen.flpButtons.Controls(0).Name, 4))
+        Dim Saved As String = Path.GetTempFileName() & ".dsf"
+        Touchscreen.SaveData(Saved)
+
+        Dim Reopened As New frmTouchscreen With {.TSModel = "TS43", .TSFilePath = Saved}
+        Reopened.Show()
+        Click(Reopened, 110, 110)
+        Assert.Equal("B1", Reopened.txtSelectedObjectName.Text)
+        Dim Images As IList = GetType(frmTouchscreen).GetField("Images", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Reopened)
+        Assert.Equal(2, Images.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ManualAddressWithoutGatewaySavesAndReopens()
+        Dim Touchscreen As frmTouchscreen = NewProjectWithButton("TS43")
+        Touchscreen.btnNetworkSettings.PerformClick()
+        Dim Settings As frmNetworkSettings = Device_Suite.My.MyProject.Forms.frmNetworkSettings
+        Settings.rbnManualIP.Checked = True
+        Settings.txtIP.Text = "192.168.1.50"
+        Settings.txtMask.Text = "255.255.255.0"
+        Settings.txtGateway.Text = ""
+        ' The window has no shown MDI parent here, so PerformClick would not reach it.
+        GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Settings.btnNetworkOk, {EventArgs.Empty})
+        Dim Saved As String = Path.GetTempFileName() & ".dsf"
+        Touchscreen.SaveData(Saved)
+
+        Dim Reopened As New frmTouchscreen With {.TSModel = "TS43", .TSFilePath = Saved}
+        Reopened.Show()
+        Reopened.btnNetworkSettings.PerformClick()
+        Settings = Device_Suite.My.MyProject.Forms.frmNetworkSettings
+        Assert.Equal("192.168.1.50", IPByteArray2String(Settings.NetworkSettings.IP))
+        Settings.Close()
+    End Sub
+
 End Class
