@@ -170,12 +170,25 @@ ClosePortEnd:
         RemoveSerialPort(PortName)
     End Sub
 
+    ''' <summary>
+    ''' The number that ends a port name: "COM12" gives 12 and "/dev/ttyS0" gives 0. A name that does
+    ''' not end in digits throws.
+    ''' </summary>
+    Private Function PortNumber(ByVal PortName As String) As Integer
+        Dim Start As Integer = Len(PortName)
+        Do While Start > 0
+            If Not IsNumeric(Mid(PortName, Start, 1)) Then Exit Do
+            Start = Start - 1
+        Loop
+        Return CInt(Mid(PortName, Start + 1))
+    End Function
+
     Public Sub SerialRxHandler(sender As Object, e As System.EventArgs)
         Dim s As IO.Ports.SerialPort = CType(sender, IO.Ports.SerialPort)
         ' The number that ends the port name is the index into SerialPortRxData: "COM12" uses slot
         ' 12 and "/dev/ttyS0" slot 0. This line sits outside the Try, so a name that does not end
         ' in digits throws from the event handler.
-        Dim PortNumberIndex As Integer = CInt(System.Text.RegularExpressions.Regex.Match(s.PortName, "\d+$").Value)
+        Dim PortNumberIndex As Integer = PortNumber(s.PortName)
         Try
             'check that the receive buffer is large enough, and if not, enlarge it
             If IsNothing(SerialPortRxData) Then ReDim SerialPortRxData(PortNumberIndex)
@@ -261,7 +274,7 @@ ClosePortEnd:
         TmrSerial.Start()
         ' Same slot rule as SerialRxHandler: the digits that end the port name pick the receive
         ' buffer to poll.
-        Dim i As Integer = CInt(System.Text.RegularExpressions.Regex.Match(Comport.PortName, "\d+$").Value)
+        Dim i As Integer = PortNumber(Comport.PortName)
         Dim CharCount As Integer = 0
         Dim CharCountTime As Integer = 0
         While TmrSerial.ElapsedMilliseconds < Timeout

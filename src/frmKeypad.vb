@@ -18,6 +18,7 @@ Public Class frmKeypad
     Private VolumeEntry() As Byte = {}
 
     Private KPFilename As String = ""
+    Private bChanges As Boolean
     Private LabelEditing As Boolean
     Private UndoStack As New Stack(Of Byte())
     Private RedoStack As New Stack(Of Byte())
@@ -62,6 +63,22 @@ Public Class frmKeypad
         cboProtocol.SelectedIndex = 0
         ShowButtons()
         lstButtons.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>
+    ''' As frmTouchscreen does: offers to save changes, then leaves the main window with nothing to
+    ''' save, cut, copy or undo.
+    ''' </summary>
+    Private Sub frmKeypad_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If bChanges Then
+            Dim R As MsgBoxResult = MsgBox("You have unsaved changes, would you like to save them now?", vbYesNo)
+            If R = vbYes Then DoSave()
+        End If
+        frmMain.CloseToolStripMenuItem.Enabled = False
+        frmMain.SaveToolStripMenuItem.Enabled = False
+        frmMain.SaveAsToolStripMenuItem.Enabled = False
+        frmMain.MainCutCopyDisable()
+        frmMain.MainUndoRedoDisable()
     End Sub
 
     Private Sub NewProject()
@@ -109,6 +126,7 @@ Public Class frmKeypad
         compile(Snapshot)
         UndoStack.Push(Snapshot)
         RedoStack.Clear()
+        bChanges = True
         frmMain.MainUndoRedoEnable()
     End Sub
 
@@ -118,9 +136,10 @@ Public Class frmKeypad
     Private Sub txtButtonLabel_TextChanged(sender As Object, e As EventArgs) Handles txtButtonLabel.TextChanged
         If txtButtonLabel.Text = Labels(SelectedButton) Then Exit Sub
         If Not LabelEditing Then BeginEdit()
-        LabelEditing = True
         Labels(SelectedButton) = txtButtonLabel.Text
+        ' ShowButtons reselects the button, which ends the label edit, so the edit goes on after it.
         ShowButtons()
+        LabelEditing = True
     End Sub
 
 #Region "Driver library"
@@ -160,19 +179,41 @@ Public Class frmKeypad
     ''' The driver of the chosen manufacturer and model, or Nothing.
     ''' </summary>
     Private Function SelectedDriver() As structLibData?
+        Return FindDriver(cboProtocol.Text, cboManufacturer.Text, cboModel.Text)
+    End Function
+
+    Private Function FindDriver(Protocol As String, Manufacturer As String, Model As String) As structLibData?
         Dim Index As Integer
-        Select Case cboProtocol.Text
+        Select Case Protocol
             Case "Serial"
-                Index = LibraryHelpers.GetSerialLibraryIndex(cboManufacturer.Text, cboModel.Text)
+                Index = LibraryHelpers.GetSerialLibraryIndex(Manufacturer, Model)
                 If Index <> -1 Then Return LibDataSerial(Index)
             Case "IR"
-                Index = LibraryHelpers.GetIRLibraryIndex(cboManufacturer.Text, cboModel.Text)
+                Index = LibraryHelpers.GetIRLibraryIndex(Manufacturer, Model)
                 If Index <> -1 Then Return LibDataIR(Index)
             Case "Ethernet"
-                Index = LibraryHelpers.GetEthernetLibraryIndex(cboManufacturer.Text, cboModel.Text)
+                Index = LibraryHelpers.GetEthernetLibraryIndex(Manufacturer, Model)
                 If Index <> -1 Then Return LibDataEthernet(Index)
         End Select
         Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' The library name of a stored command: the command of the entry's driver whose library text
+    ''' gives the same bytes, quoted text and [CSn] checksums included.
+    ''' </summary>
+    Private Function CommandName(Protocol As String, Name As String, Command() As Byte) As String
+        Dim Driver As structLibData? = FindDriver(Protocol, Mid(Name, 1, InStr(Name, "|") - 1), Mid(Name, InStr(Name, "|") + 1))
+        If Not Driver.HasValue Then Return ""
+        Dim CommandHex As String = ByteArray2HexString(Command, 0, Command.Length)
+        For j As Integer = 0 To Driver.Value.CommandStrings.Count - 1
+            Try
+                Dim LibraryBytes() As Byte = CommandBytes(Driver.Value.CommandStrings(j))
+                If ByteArray2HexString(LibraryBytes, 0, LibraryBytes.Length) = CommandHex Then Return Driver.Value.CommandNames(j)
+            Catch ex As Exception
+            End Try
+        Next
+        Return ""
     End Function
 
     Private Sub cboModel_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboModel.SelectedIndexChanged
@@ -284,18 +325,16 @@ Public Class frmKeypad
         For Each Entry As Byte() In Scripts(SelectedButton)
             Dim Name As String = "", Settings() As Byte = {}, Command() As Byte = {}
             SplitEntry(Entry, Name, Settings, Command)
-            Dim Model As String = Mid(Name, InStr(Name, "|") + 1)
-            Dim CommandHex As String = ByteArray2HexString(Command, 0, Command.Length)
             Dim Decoded As String
             Select Case Entry(0)
                 Case EntrySerial
                     Decoded = "Serial " & (Settings(0) * 65536 + Settings(1) * 256 + Settings(2)) & "," & "noe"(Settings(3)) & "," & Settings(4) & "," & Settings(5) &
-                        " " & Name & ": " & KPHelpers.GetSerialCommandName(Model, CommandHex)
+                        " " & Name & ": " & CommandName("Serial", Name, Command)
                 Case EntryEthernet
                     Decoded = If(Settings(0) = 1, "UDP ", "TCP ") & IPByteArray2String(Settings.Skip(1).Take(4).ToArray) & ":" & (Settings(5) * 256 + Settings(6)) &
-                        " " & Name & ": " & LibraryHelpers.GetEthernetLibraryCommandName(Model, CommandHex)
+                        " " & Name & ": " & CommandName("Ethernet", Name, Command)
                 Case Else
-                    Decoded = "IR " & Name & ": " & KPHelpers.GetIRCommandName(Model, Drivers.Format(CommandHex, "IR"))
+                    Decoded = "IR " & Name & ": " & CommandName("IR", Name, Command)
             End Select
             lstScript.Items.Add(Decoded)
             frmScriptDecoder.lstScriptBytes.Items.Add(FormwatHex(ByteArray2HexString(Entry, 0, Entry.Length)))
@@ -545,7 +584,8 @@ Public Class frmKeypad
         UndoStack.Clear()
         RedoStack.Clear()
         KPFilename = filename
-        Me.Text = Mid(filename, InStrRev(filename, "\") + 1)
+        bChanges = False
+        Me.Text = IO.Path.GetFileName(filename)
     End Sub
 
     Public Sub SaveData(filename As String)
@@ -554,7 +594,8 @@ Public Class frmKeypad
         compile(Image)
         IO.File.WriteAllBytes(filename, Image)
         KPFilename = filename
-        Me.Text = Mid(filename, InStrRev(filename, "\") + 1)
+        bChanges = False
+        Me.Text = IO.Path.GetFileName(filename)
     End Sub
 
     Public Sub DoSave()

@@ -28,6 +28,8 @@ Public Class KeypadTests
         Keypad.lstButtons.SelectedIndex = 2
         AddCommand(Keypad, "Serial", "Acme", "A2", "Power/Off")
         AddCommand(Keypad, "IR", "Acme", "T1", "Power")
+        AddCommand(Keypad, "Serial", "Acme", "A2", "Input/CD")
+        AddCommand(Keypad, "Serial", "Acme", "A2", "Volume/Up")
         Keypad.txtButtonLabel.Text = "Lounge"
         Dim FileName As String = Path.GetTempFileName()
         Keypad.SaveData(FileName)
@@ -39,7 +41,8 @@ Public Class KeypadTests
         Reopened.LoadData(FileName)
         Reopened.lstButtons.SelectedIndex = 2
         Assert.Equal(Image(Keypad), Image(Reopened))
-        Assert.Equal({"Serial 9600,n,8,1 Acme|A2: Power/Off", "IR Acme|T1: Power"}, Reopened.lstScript.Items.Cast(Of String))
+        Assert.Equal({"Serial 9600,n,8,1 Acme|A2: Power/Off", "IR Acme|T1: Power", "Serial 9600,n,8,1 Acme|A2: Input/CD",
+            "Serial 9600,n,8,1 Acme|A2: Volume/Up"}, Reopened.lstScript.Items.Cast(Of String))
         Assert.Equal("Button 3 - Lounge", Reopened.lstButtons.Items(2))
     End Sub
 
@@ -86,6 +89,24 @@ Public Class KeypadTests
         Keypad.DoScriptPaste()
         Keypad.DoScriptDelete()
         Assert.Equal(1, Keypad.lstScript.Items.Count)
+
+        ' One Undo takes back the whole label typed since the button was selected.
+        Keypad.lstButtons.SelectedIndex = 1
+        For Each Typed As String In {"K", "Ki", "Kit"}
+            Keypad.txtButtonLabel.Text = Typed
+        Next
+        Keypad.DoUndo()
+        Assert.Equal("", Keypad.txtButtonLabel.Text)
+    End Sub
+
+    <Fact>
+    Public Sub SaveAfterTheKeypadIsClosedHasNothingToSave()
+        Dim Main As frmMain = Device_Suite.My.MyProject.Forms.frmMain
+        Dim Keypad As frmKeypad = OpenKeypad("KP10")
+        Main.SaveToolStripMenuItem.Enabled = True
+        Keypad.Close()
+        Assert.False(Main.SaveToolStripMenuItem.Enabled)
+        Main.SaveToolStripMenuItem.PerformClick()
     End Sub
 
 End Class

@@ -6,7 +6,7 @@ Public Class LibraryTests
         Directory.CreateDirectory(Path.Combine(Root, "Acme", "IR"))
         Directory.CreateDirectory(Path.Combine(Root, "Beta", "Ethernet"))
         File.WriteAllLines(Path.Combine(Root, "Acme", "RS232", "Amp.dsl"), {"MANUFACTURER=Acme", "TYPE=SERIAL", "VERSION=2", "CODESET=1",
-            "PROTOCOL=9600,n,8,1", "DEVICETYPE=Amplifier", "MODELS=A1,A2", "Power/On=0A01", "Power/Off=0A00", "ENDCODESET"})
+            "PROTOCOL=9600,n,8,1", "DEVICETYPE=Amplifier", "MODELS=A1,A2", "Power/On=0A01", "Power/Off=0A00", "Input/CD=""CD""0D", "Volume/Up=021020[CS1]", "ENDCODESET"})
         File.WriteAllLines(Path.Combine(Root, "Acme", "IR", "Tv.dsl"), {"MANUFACTURER=Acme", "TYPE=IR", "VERSION=1", "CODESET=3",
             "DEVICETYPE=TV", "MODELS=T1", "Power=0000 006D 0001 0000 0010 0020", "ENDCODESET"})
         File.WriteAllLines(Path.Combine(Root, "Beta", "Ethernet", "Proj.dsl"), {"MANUFACTURER=Beta", "TYPE=ETHERNET", "VERSION=1", "CODESET=2",
@@ -23,8 +23,8 @@ Public Class LibraryTests
         Assert.Single(LibDataSerial)
         Assert.Equal(Root & "\Acme\RS232\Amp.dsl", LibDataSerial(0).Filename)
         Assert.Equal({"9600", "n", "8", "1"}, LibDataSerial(0).Protocol)
-        Assert.Equal({"Power/On", "Power/Off"}, LibDataSerial(0).CommandNames)
-        Assert.Equal({"0A01", "0A00"}, LibDataSerial(0).CommandStrings)
+        Assert.Equal({"Power/On", "Power/Off", "Input/CD", "Volume/Up"}, LibDataSerial(0).CommandNames)
+        Assert.Equal({"0A01", "0A00", """CD""0D", "021020[CS1]"}, LibDataSerial(0).CommandStrings)
         Assert.Equal({"UDP", "4352"}, LibDataEthernet(0).Protocol)
         Assert.Equal("3", LibDataIR(0).Codeset)
         Assert.Equal("Acme", Library.SerialLib(0).Manufacturer)
