@@ -1014,7 +1014,7 @@ Public Class frmMain
 
         frmDriverManager.Show()
     End Sub
-    Private Sub A25WToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub A25WToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles A25WToolStripMenuItem.Click
         frmAudio.MdiParent = Me
         frmAudio.Model = "1A-25W"
         frmAudio.Show()

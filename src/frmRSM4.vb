@@ -487,6 +487,7 @@ Public Class frmRSM4
             Exit Sub
         End If
         bChanges = True
+        StorePortData(CurrentPort)
 
         If bConnected = False Then
             Exit Sub
@@ -872,9 +873,8 @@ Public Class frmRSM4
             End If
             PortData(i).nData = CByte(fp.ReadByte)
             PortData(i).nStop = CByte(fp.ReadByte)
-            ' The file keeps the interval in milliseconds as one byte, not in the 10 ms units used
-            ' on the serial link.
-            PortData(i).Interval = fp.ReadByte
+            ' The file keeps the interval in 10 ms units as one byte, as the serial link does.
+            PortData(i).Interval = fp.ReadByte * 10
         Next i
 
         For i = 0 To 9
@@ -978,7 +978,7 @@ Public Class frmRSM4
             End If
             fp.WriteByte(PortData(i).nData)
             fp.WriteByte(PortData(i).nStop)
-            fp.WriteByte(CByte(PortData(i).Interval))
+            fp.WriteByte(CByte(PortData(i).Interval \ 10))
         Next i
 
         'Presets
