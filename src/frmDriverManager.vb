@@ -346,8 +346,8 @@ NextDriver:
     Private Function IsInsideFolder(baseFolder As String, target As String) As Boolean
         Try
             Dim fullBase As String = System.IO.Path.GetFullPath(baseFolder)
-            If Not fullBase.EndsWith("\") Then
-                fullBase = fullBase & "\"
+            If Not fullBase.EndsWith(System.IO.Path.DirectorySeparatorChar) Then
+                fullBase = fullBase & System.IO.Path.DirectorySeparatorChar
             End If
             Dim fullTarget As String = System.IO.Path.GetFullPath(target)
             Return fullTarget.StartsWith(fullBase, StringComparison.OrdinalIgnoreCase)
@@ -637,7 +637,7 @@ NextDriver:
             My.Computer.FileSystem.CreateDirectory(sDir)
         End If
         'Copy file from temp extracted download location into location in library
-        My.Computer.FileSystem.CopyFile(My.Settings.FirmwareFilePath & "\temp" & "\" & DriverFiles(id).Filename, srcFile, True)
+        My.Computer.FileSystem.CopyFile(My.Settings.FirmwareFilePath & "\Temp" & "\" & DriverFiles(id).Filename, srcFile, True)
         'Increase device count
         DeviceCount = DeviceCount + DriverFiles(id).Models.Split(","c).Length
 

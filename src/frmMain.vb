@@ -466,16 +466,15 @@ Public Class frmMain
         If (OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
             OldFileName = OpenFileDialog1.FileName
             NewFileName = OldFileName
-            NewFileName = "\" & Mid(NewFileName, (InStrRev(NewFileName, "\") + 1))
+            NewFileName = "\" & Path.GetFileName(NewFileName)
             NewFilePath = ""
             ComType = ""
             Manu = ""
 
             OldFileContents = My.Computer.FileSystem.ReadAllText(OldFileName)
-            ' Split on Environment.NewLine splits on its first character, vbCr. Every line after
-            ' the first therefore keeps a leading vbLf, which is why TYPE= is checked from
-            ' position 2 and its value is read from position 7.
-            Arr = OldFileContents.Split(Environment.NewLine)
+            ' CR is dropped and the text split at LF, so files with LF or CRLF line ends give the
+            ' same lines, without line-end characters.
+            Arr = Split(Replace(OldFileContents, vbCr, ""), vbLf)
             Manu = Arr(0)
             If Mid(Manu, 1, 13) <> "MANUFACTURER=" Then
                 MsgBox("Invalid driver file, import aborted.")
@@ -487,14 +486,14 @@ Public Class frmMain
             Manu = Globalization.CultureInfo.CurrentCulture.TextInfo.ToTitleCase(Manu)
 
             ComType = Arr(1)
-            If Mid(ComType, 2, 5) <> "TYPE=" Then
+            If Mid(ComType, 1, 5) <> "TYPE=" Then
                 MsgBox("Invalid driver file, import aborted.")
                 Exit Sub
             End If
 
             ' SERIAL maps to the RS232 folder and ETHERNET to the Ethernet folder. Any other type
             ' is used as the folder name unchanged.
-            ComType = Mid(ComType, 7)
+            ComType = Mid(ComType, 6)
             If ComType = "SERIAL" Then
                 ComType = "RS232"
             End If
@@ -543,7 +542,7 @@ Public Class frmMain
         If (OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
             OrgFileName = OpenFileDialog1.FileName
 
-            SaveFileDialog1.FileName = Mid(OrgFileName, (InStrRev(OrgFileName, "\") + 1))
+            SaveFileDialog1.FileName = Path.GetFileName(OrgFileName)
             SaveFileDialog1.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
             SaveFileDialog1.Filter = "Device Suite Library Files|*.dsl"
             SaveFileDialog1.Title = "Select location to export to."

@@ -58,4 +58,69 @@ Public Class LibraryTests
         Assert.Equal(Before.Version, After.Version)
     End Sub
 
+    Private Shared Function AllControls(Parent As Windows.Forms.Control) As IEnumerable(Of Windows.Forms.Control)
+        Return Parent.Controls.Cast(Of Windows.Forms.Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    <Fact>
+    Public Sub ImportedDriverLandsInItsManufacturerAndTypeFolder()
+        Dim Root As String = MakeLibrary()
+        LibraryLoadData()
+        Dim Driver As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".dsl")
+        File.WriteAllText(Driver, "MANUFACTURER=gamma" & vbLf & "TYPE=SERIAL" & vbLf & "VERSION=1" & vbLf & "CODESET=1" & vbLf &
+            "PROTOCOL=9600,n,8,1" & vbLf & "DEVICETYPE=Amplifier" & vbLf & "MODELS=G1" & vbLf & "Power/On=0A01" & vbLf & "ENDCODESET" & vbLf)
+        ' Answers the file dialog that Drivers > Import opens, as a user typing the name.
+        Dim Answer As New Windows.Forms.Timer With {.Interval = 300}
+        AddHandler Answer.Tick, Sub()
+                                    For Each Dialog As Windows.Forms.Form In Windows.Forms.Application.OpenForms
+                                        Dim Controls As IEnumerable(Of Windows.Forms.Control) = AllControls(Dialog)
+                                        Dim Open As Windows.Forms.Button = Controls.OfType(Of Windows.Forms.Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")
+                                        If Open IsNot Nothing Then
+                                            Answer.Stop()
+                                            Controls.OfType(Of Windows.Forms.ComboBox).First(Function(c) c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown).Text = Driver
+                                            Open.PerformClick()
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        Answer.Start()
+        Device_Suite.My.MyProject.Forms.frmMain.ImportToolStripMenuItem.PerformClick()
+        Assert.True(File.Exists(Path.Combine(Root, "Gamma", "RS232", Path.GetFileName(Driver))))
+        Assert.Contains("gamma", Library.SerialLib.Select(Function(m) m.Manufacturer))
+    End Sub
+
+    <Fact>
+    Public Sub DriverPackageInstallsUpdatesAndNewDrivers()
+        Dim Root As String = MakeLibrary()
+        LibraryLoadData()
+        Dim Firmware As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(Firmware)
+        Device_Suite.My.MySettings.Default.FirmwareFilePath = Firmware
+        Dim Package As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".zip")
+        Using Zip As IO.Compression.ZipArchive = IO.Compression.ZipFile.Open(Package, IO.Compression.ZipArchiveMode.Create)
+            For Each Driver As String() In {New String() {"Acme/RS232/Amp.dsl", "Acme", "3"}, New String() {"Acme/RS232/Mixer.dsl", "Acme", "1"}, New String() {"Delta/RS232/Dac.dsl", "Delta", "1"}}
+                Using Writer As New StreamWriter(Zip.CreateEntry(Driver(0)).Open())
+                    Writer.Write("MANUFACTURER=" & Driver(1) & vbCrLf & "TYPE=SERIAL" & vbCrLf & "VERSION=" & Driver(2) & vbCrLf & "CODESET=1" & vbCrLf &
+                        "PROTOCOL=9600,n,8,1" & vbCrLf & "DEVICETYPE=Amplifier" & vbCrLf & "MODELS=M1" & vbCrLf & "Power/On=0A01" & vbCrLf & "ENDCODESET" & vbCrLf)
+                End Using
+            Next
+        End Using
+        Device_Suite.My.MyProject.Forms.frmMain.DriverPackageURL = New Uri(Package).AbsoluteUri
+
+        Dim Manager As New frmDriverManager
+        Manager.Show()
+        Dim Waited As Integer = 0
+        Do Until Manager.btnAll.Enabled OrElse Waited > 100
+            Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(50)
+            Waited += 1
+        Loop
+        Assert.Equal(2, Manager.lstNewDrivers.Items.Count)
+        Assert.Equal(1, Manager.lstUpdates.Items.Count)
+        Manager.btnAll.PerformClick()
+        Manager.Close()
+        Assert.Equal({"3", "1", "1"}, LibDataSerial.Select(Function(d) d.Version).OrderByDescending(Function(v) v))
+        Assert.True(File.Exists(Path.Combine(Root, "Delta", "RS232", "Dac.dsl")))
+    End Sub
+
 End Class
