@@ -329,8 +329,9 @@ ClosePortEnd:
         'keep the UDP receiver going
         If ListenerReady = False Then
             NetworkDevices = New List(Of structNetworkDevices)
-            StartUDPListener()
+            ' The socket comes first: the listener ends at once while UDPs is Nothing.
             StartUDPSender()
+            StartUDPListener()
         End If
         NetworkDevices.Clear()
         SendUDPPing()

@@ -59,4 +59,28 @@ Public Class NetworkTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SearchListsTheStandInDevice()
+        ' The search is a broadcast, so the tests run inside `unshare -rn`, loopback only (README).
+        Assert.True(Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces().All(Function(n) n.NetworkInterfaceType = Net.NetworkInformation.NetworkInterfaceType.Loopback), "Run the tests inside unshare -rn.")
+        Dim Device As New NetworkDevice.Device("127.0.0.2", "KP10NVE", "1.10", "Hall", "IPWeb", "3.14.4.3066")
+        Device.Start(True)
+        Try
+            Dim Programmer As New frmNetworkProgrammer
+            Programmer.Show()
+            Dim Waited As Integer = 0
+            Do Until Programmer.tvwDiscovered.Nodes.Find("127.0.0.2", True).Length > 0 OrElse Waited > 100
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+                Waited += 1
+            Loop
+            Assert.Equal("127.0.0.2 - Hall", Programmer.tvwDiscovered.Nodes.Find("127.0.0.2", True)(0).Text)
+            Dim Found As structNetworkDevices = NetworkDevices.First(Function(d) d.IP = "127.0.0.2")
+            Assert.Equal({"KP10NVE", "1.10", "IPWeb", "14.4"}, {Found.ProductName, Found.FirmwareVersion, Found.IPProductName, Found.IPFirmwareVersion})
+            Programmer.Close()
+        Finally
+            Device.Stop()
+        End Try
+    End Sub
+
 End Class

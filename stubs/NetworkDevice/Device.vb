@@ -2,7 +2,8 @@
 ' programming jobs can run on this machine. It answers on the address it is given:
 '   TCP 55555: DSD? (identity), ERP/PGP/RST/RDP (project memory), ERM/WRA/WRB/WRE/PJP/RBT
 '              (keypad firmware upgrade); every command is answered ACK except DSD? and RDP.
-'   UDP 55555: DSD? discovery, answered with the IP module's product and firmware too.
+'   UDP 55555: the DSD? discovery broadcast, answered from the device's own address with the IP
+'              module's product and firmware too.
 '   HTTP 80:   PUT of the web image or a touchscreen file, kept by its path.
 ' What is programmed is kept in memory, so an upload returns what was sent.
 Public Class Device
@@ -122,10 +123,15 @@ Public Class Device
     End Function
 
     Private Sub AnswerDiscovery()
-        Dim Udp As New UdpClient(New IPEndPoint(Address, 55555))
+        ' The search goes to 255.255.255.255:55555. A socket bound there hears it beside the
+        ' program's own socket on that port and other stand-ins; the answer leaves from Address.
+        Dim Listener As New UdpClient()
+        Listener.Client.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
+        Listener.Client.Bind(New IPEndPoint(IPAddress.Broadcast, 55555))
+        Dim Udp As New UdpClient(New IPEndPoint(Address, 0))
         Do
             Dim Sender As New IPEndPoint(IPAddress.Any, 0)
-            Dim Data() As Byte = Udp.Receive(Sender)
+            Dim Data() As Byte = Listener.Receive(Sender)
             If Encoding.ASCII.GetString(Data) = "DSD?" Then
                 Dim Reply() As Byte = Encoding.ASCII.GetBytes("DSD=" & Product & "|" & Firmware & "|" & Label & "|" & IPProduct & "|" & IPFirmware)
                 Udp.Send(Reply, Reply.Length, Sender)
