@@ -4,6 +4,17 @@ Imports System.Windows.Forms
 
 Public Class TouchscreenTests
 
+    ''' <summary>
+    ''' The name, position and size the next placed object takes, as a drop on the page sets them.
+    ''' </summary>
+    Private Shared Sub PlaceNextObject(Touchscreen As frmTouchscreen)
+        Touchscreen.txtSelectedObjectName.Text = "B1"
+        Touchscreen.txtSelectedControlX.Text = "100"
+        Touchscreen.txtSelectedControlY.Text = "100"
+        Touchscreen.txtSelectedControlWidth.Text = "40"
+        Touchscreen.txtSelectedControlHeight.Text = "40"
+    End Sub
+
     Private Shared Function NewProjectWithButton(Model As String) As frmTouchscreen
         Dim Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(Folder)
@@ -13,11 +24,7 @@ Public Class TouchscreenTests
         End Using
         Dim Touchscreen As New frmTouchscreen With {.TSModel = Model}
         Touchscreen.Show()
-        Touchscreen.txtSelectedObjectName.Text = "B1"
-        Touchscreen.txtSelectedControlX.Text = "100"
-        Touchscreen.txtSelectedControlY.Text = "100"
-        Touchscreen.txtSelectedControlWidth.Text = "40"
-        Touchscreen.txtSelectedControlHeight.Text = "40"
+        PlaceNextObject(Touchscreen)
         Touchscreen.AddButtonToPage(1, Folder & "\up.png")
         Return Touchscreen
     End Function
@@ -83,11 +90,7 @@ Public Class TouchscreenTests
         Dim Touchscreen As New frmTouchscreen With {.TSModel = "TS43"}
         Touchscreen.Show()
         Touchscreen.ShowButtonsTab()
-        Touchscreen.txtSelectedObjectName.Text = "B1"
-        Touchscreen.txtSelectedControlX.Text = "100"
-        Touchscreen.txtSelectedControlY.Text = "100"
-        Touchscreen.txtSelectedControlWidth.Text = "40"
-        Touchscreen.txtSelectedControlHeight.Text = "40"
+        PlaceNextObject(Touchscreen)
         ' As Picture1_DragDrop does for a button thumbnail dropped on the page.
         Touchscreen.AddButtonToPage(1, Mid(Touchscreen.flpButtons.Controls(0).Name, 4))
         Dim Saved As String = Path.GetTempFileName() & ".dsf"
