@@ -205,11 +205,9 @@ Public Class frmKeypad
     Private Function CommandName(Protocol As String, Name As String, Command() As Byte) As String
         Dim Driver As structLibData? = FindDriver(Protocol, Mid(Name, 1, InStr(Name, "|") - 1), Mid(Name, InStr(Name, "|") + 1))
         If Not Driver.HasValue Then Return ""
-        Dim CommandHex As String = ByteArray2HexString(Command, 0, Command.Length)
         For j As Integer = 0 To Driver.Value.CommandStrings.Count - 1
             Try
-                Dim LibraryBytes() As Byte = CommandBytes(Driver.Value.CommandStrings(j))
-                If ByteArray2HexString(LibraryBytes, 0, LibraryBytes.Length) = CommandHex Then Return Driver.Value.CommandNames(j)
+                If CommandBytes(Driver.Value.CommandStrings(j)).SequenceEqual(Command) Then Return Driver.Value.CommandNames(j)
             Catch ex As Exception
             End Try
         Next
