@@ -109,12 +109,7 @@ Public Class LibraryTests
 
         Dim Manager As New frmDriverManager
         Manager.Show()
-        Dim Waited As Integer = 0
-        Do Until Manager.btnAll.Enabled OrElse Waited > 100
-            Windows.Forms.Application.DoEvents()
-            Threading.Thread.Sleep(50)
-            Waited += 1
-        Loop
+        WaitUntil(Function() Manager.btnAll.Enabled, 100)
         Assert.Equal(2, Manager.lstNewDrivers.Items.Count)
         Assert.Equal(1, Manager.lstUpdates.Items.Count)
         Manager.btnAll.PerformClick()

@@ -33,12 +33,7 @@ Public Class NetworkTests
 
             CallPrivate(Programmer, "btnProgramAll_Click")
             Dim Status As ListViewItem.ListViewSubItem = Programmer.lstProgramList.Items(0).SubItems(5)
-            Dim Waited As Integer = 0
-            Do Until Status.Text = "Download Complete" OrElse Status.Text = "Download Failed" OrElse Waited > 200
-                Application.DoEvents()
-                Threading.Thread.Sleep(50)
-                Waited += 1
-            Loop
+            WaitUntil(Function() Status.Text = "Download Complete" OrElse Status.Text = "Download Failed", 200)
             Assert.Equal("Download Complete", Status.Text)
 
             ' Read the device memory back as an upload does.
@@ -68,12 +63,7 @@ Public Class NetworkTests
         Try
             Dim Programmer As New frmNetworkProgrammer
             Programmer.Show()
-            Dim Waited As Integer = 0
-            Do Until Programmer.tvwDiscovered.Nodes.Find("127.0.0.2", True).Length > 0 OrElse Waited > 100
-                Application.DoEvents()
-                Threading.Thread.Sleep(50)
-                Waited += 1
-            Loop
+            WaitUntil(Function() Programmer.tvwDiscovered.Nodes.Find("127.0.0.2", True).Length > 0, 100)
             Assert.Equal("127.0.0.2 - Hall", Programmer.tvwDiscovered.Nodes.Find("127.0.0.2", True)(0).Text)
             Dim Found As structNetworkDevices = NetworkDevices.First(Function(d) d.IP = "127.0.0.2")
             Assert.Equal({"KP10NVE", "1.10", "IPWeb", "14.4"}, {Found.ProductName, Found.FirmwareVersion, Found.IPProductName, Found.IPFirmwareVersion})

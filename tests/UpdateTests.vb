@@ -26,12 +26,7 @@ Public Class UpdateTests
         Assert.Equal("http://127.0.0.1/Drivers.zip", Main.DriverPackageURL)
         Assert.True(Main.DriverManagerToolStripMenuItem.Enabled)
         Dim Downloaded As String = Path.Combine(Firmware, "KP8V v1.20.bin")
-        Dim Waited As Integer = 0
-        Do Until File.Exists(Downloaded) OrElse Waited > 100
-            Application.DoEvents()
-            Threading.Thread.Sleep(50)
-            Waited += 1
-        Loop
+        WaitUntil(Function() File.Exists(Downloaded), 100)
         Assert.True(File.Exists(Downloaded))
     End Sub
 
