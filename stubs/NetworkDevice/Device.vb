@@ -28,10 +28,21 @@ Public Class Device
         Me.Address = IPAddress.Parse(Address)
         Me.Product = Product : Me.Firmware = Firmware : Me.Label = Label
         Me.IPProduct = IPProduct : Me.IPFirmware = IPFirmware
+        EraseProject()
+    End Sub
+
+    Private Sub EraseProject()
         For i As Integer = 0 To ProjectMemory.Length - 1
             ProjectMemory(i) = &HFF
         Next
     End Sub
+
+    ''' <summary>
+    ''' The DSD= answer: product, firmware and label, then whatever Extra adds.
+    ''' </summary>
+    Private Function Identity(Extra As String) As Byte()
+        Return Encoding.ASCII.GetBytes("DSD=" & Product & "|" & Firmware & "|" & Label & Extra)
+    End Function
 
     Public Sub Start(WithDiscoveryAndHttp As Boolean)
         Tcp = New TcpListener(Address, 55555)
@@ -99,11 +110,9 @@ Public Class Device
         SyncLock Me
             Select Case Command
                 Case "DSD"
-                    Return Encoding.ASCII.GetBytes("DSD=" & Product & "|" & Firmware & "|" & Label)
+                    Return Identity("")
                 Case "ERP"
-                    For i As Integer = 0 To ProjectMemory.Length - 1
-                        ProjectMemory(i) = &HFF
-                    Next
+                    EraseProject()
                 Case "PGP"
                     Array.Copy(Message, 6, ProjectMemory, Offset(Message), 48)
                 Case "RDP"
@@ -133,7 +142,7 @@ Public Class Device
             Dim Sender As New IPEndPoint(IPAddress.Any, 0)
             Dim Data() As Byte = Listener.Receive(Sender)
             If Encoding.ASCII.GetString(Data) = "DSD?" Then
-                Dim Reply() As Byte = Encoding.ASCII.GetBytes("DSD=" & Product & "|" & Firmware & "|" & Label & "|" & IPProduct & "|" & IPFirmware)
+                Dim Reply() As Byte = Identity("|" & IPProduct & "|" & IPFirmware)
                 Udp.Send(Reply, Reply.Length, Sender)
             End If
         Loop
