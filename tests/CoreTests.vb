@@ -64,4 +64,33 @@ Public Class CoreTests
         Assert.Equal("", New frmIRCodeGenerator().GenerateCode(38, "9000 x", ""))
     End Sub
 
+    <Fact>
+    Public Sub DataConverterTurnsHexIntoTextAndBack()
+        Dim Converter As New frmDataConv
+        Converter.Show()
+        Converter.txtHex.Text = "48 69 0D 0A"
+        Converter.btnH2A.PerformClick()
+        Assert.Equal("HiCRLF", Converter.txtASCII.Text)
+        Converter.txtHex.Text = ""
+        Converter.btnA2H.PerformClick()
+        Assert.Equal("48 69 0D 0A", Converter.txtHex.Text)
+        Converter.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AudioMenuItemOpensTheAudioWindowForItsModel()
+        ' Its window opens inside the main window, so that is shown; closing it stops its timers.
+        Dim Main As New frmMain
+        Main.Show()
+        Try
+            ' The item is hidden in the menu; shown here only.
+            Main.A25WToolStripMenuItem.Visible = True
+            Main.A25WToolStripMenuItem.PerformClick()
+            Assert.True(Device_Suite.My.MyProject.Forms.frmAudio.Visible)
+            Assert.Equal("1A-25W", Device_Suite.My.MyProject.Forms.frmAudio.Text)
+        Finally
+            Main.Close()
+        End Try
+    End Sub
+
 End Class

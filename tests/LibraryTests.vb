@@ -58,10 +58,6 @@ Public Class LibraryTests
         Assert.Equal(Before.Version, After.Version)
     End Sub
 
-    Private Shared Function AllControls(Parent As Windows.Forms.Control) As IEnumerable(Of Windows.Forms.Control)
-        Return Parent.Controls.Cast(Of Windows.Forms.Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
     <Fact>
     Public Sub ImportedDriverLandsInItsManufacturerAndTypeFolder()
         Dim Root As String = MakeLibrary()
@@ -69,22 +65,7 @@ Public Class LibraryTests
         Dim Driver As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".dsl")
         File.WriteAllText(Driver, "MANUFACTURER=gamma" & vbLf & "TYPE=SERIAL" & vbLf & "VERSION=1" & vbLf & "CODESET=1" & vbLf &
             "PROTOCOL=9600,n,8,1" & vbLf & "DEVICETYPE=Amplifier" & vbLf & "MODELS=G1" & vbLf & "Power/On=0A01" & vbLf & "ENDCODESET" & vbLf)
-        ' Answers the file dialog that Drivers > Import opens, as a user typing the name.
-        Dim Answer As New Windows.Forms.Timer With {.Interval = 300}
-        AddHandler Answer.Tick, Sub()
-                                    For Each Dialog As Windows.Forms.Form In Windows.Forms.Application.OpenForms
-                                        Dim Controls As IEnumerable(Of Windows.Forms.Control) = AllControls(Dialog)
-                                        Dim Open As Windows.Forms.Button = Controls.OfType(Of Windows.Forms.Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")
-                                        If Open IsNot Nothing Then
-                                            Answer.Stop()
-                                            Controls.OfType(Of Windows.Forms.ComboBox).First(Function(c) c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown).Text = Driver
-                                            Open.PerformClick()
-                                            Exit For
-                                        End If
-                                    Next
-                                End Sub
-        Answer.Start()
-        Device_Suite.My.MyProject.Forms.frmMain.ImportToolStripMenuItem.PerformClick()
+        AnswerDialogs(Sub() Device_Suite.My.MyProject.Forms.frmMain.ImportToolStripMenuItem.PerformClick(), Driver & "|Open")
         Assert.True(File.Exists(Path.Combine(Root, "Gamma", "RS232", Path.GetFileName(Driver))))
         Assert.Contains("gamma", Library.SerialLib.Select(Function(m) m.Manufacturer))
     End Sub
@@ -116,6 +97,27 @@ Public Class LibraryTests
         Manager.Close()
         Assert.Equal({"3", "1", "1"}, LibDataSerial.Select(Function(d) d.Version).OrderByDescending(Function(v) v))
         Assert.True(File.Exists(Path.Combine(Root, "Delta", "RS232", "Dac.dsl")))
+    End Sub
+
+    <Fact>
+    Public Sub OptionsKeepTheChosenLibraryFolder()
+        Dim Chosen As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(Chosen)
+        Dim Options As New frmOptions
+        Options.Show()
+        ' The folder typed into the box is where the picker opens; OK takes it.
+        Options.txtLibraryPath.Text = Chosen
+        AnswerDialogs(Sub() Options.btnChangeLibraryPath.PerformClick(), "OK")
+        Options.btnClose.PerformClick()
+        Assert.Equal(Chosen, New Device_Suite.My.MySettings().LibraryFilePath)
+    End Sub
+
+    <Fact>
+    Public Sub ExportedDriverIsWrittenByteForByte()
+        Dim Driver As String = Path.Combine(MakeLibrary(), "Acme", "RS232", "Amp.dsl")
+        Dim Target As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".dsl")
+        AnswerDialogs(Sub() Device_Suite.My.MyProject.Forms.frmMain.ExportToolStripMenuItem.PerformClick(), Driver & "|Open", Target & "|Save", "OK")
+        Assert.Equal(File.ReadAllBytes(Driver), File.ReadAllBytes(Target))
     End Sub
 
 End Class

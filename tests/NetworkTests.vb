@@ -3,10 +3,6 @@ Imports System.Windows.Forms
 
 Public Class NetworkTests
 
-    Private Shared Sub CallPrivate(Target As Object, Name As String)
-        Target.GetType().GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {Nothing, EventArgs.Empty})
-    End Sub
-
     <Fact>
     Public Sub ProgrammedProjectUploadsAsTheSameImage()
         Dim Device As New NetworkDevice.Device("127.0.0.1", "KP10NVE", "1.10", "Hall", "IPWeb", "1.00")
@@ -68,6 +64,45 @@ Public Class NetworkTests
             Dim Found As structNetworkDevices = NetworkDevices.First(Function(d) d.IP = "127.0.0.2")
             Assert.Equal({"KP10NVE", "1.10", "IPWeb", "14.4"}, {Found.ProductName, Found.FirmwareVersion, Found.IPProductName, Found.IPFirmwareVersion})
             Programmer.Close()
+        Finally
+            Device.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CodeTestUtilityListsTheDevicesAnswerOverTcp()
+        Dim Device As New NetworkDevice.Device("127.0.0.1", "KP10NVE", "1.10", "Hall", "IPWeb", "1.00")
+        Device.Start(False)
+        Try
+            Dim Capture As New frmDataCapture
+            Capture.Show()
+            Capture.rbnEthernet.Checked = True
+            Capture.txtIPAddress.Text = "127.0.0.1"
+            Capture.txtIPPort.Text = "55555"
+            Capture.btnConnection.PerformClick()
+            Capture.txtTx.Text = "44 53 44 3F"
+            Capture.btnTx.PerformClick()
+            WaitUntil(Function() Capture.lstRx.Items.Count > 0, 100)
+            ' DSD=KP10NVE|1.10|Hall
+            Assert.Equal({"44 53 44 3D 4B 50 31 30 4E 56 45 7C 31 2E 31 30 7C 48 61 6C 6C"}, Capture.lstRx.Items.Cast(Of String))
+            Capture.Close()
+        Finally
+            Device.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ProgramDeviceConnectsByAddressAndSelectsTheDevice()
+        Dim Device As New NetworkDevice.Device("127.0.0.1", "KP10NVE", "1.10", "Hall", "IPWeb", "1.00")
+        Device.Start(False)
+        Try
+            ' The window is not shown, so it does not search.
+            Dim Programmer As New frmProgrammer2
+            Programmer.txtManualIPAddress.Text = "127.0.0.1"
+            CallPrivate(Programmer, "btnConnect_Click")
+            Assert.Equal("127.0.0.1", Programmer.SelectedDeviceLocation)
+            Assert.Equal({"Product - KP10NVE", "Hall", "v1.10"}, {Programmer.lblProduct.Text, Programmer.lblDeviceName.Text, Programmer.lblFW1.Text})
+            CallPrivate(Programmer, "btnDisconnect_Click")
         Finally
             Device.Stop()
         End Try

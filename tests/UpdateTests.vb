@@ -44,4 +44,14 @@ Public Class UpdateTests
         Assert.Equal("0", Settings.LibraryTop)
     End Sub
 
+    <Fact>
+    Public Sub WebCheckWarnsAfterNinetyDaysAndSavesTheNextStage()
+        Device_Suite.My.MySettings.Default.LastWebCheck = Now.AddDays(-100)
+        Device_Suite.My.MySettings.Default.WebCheckWarning = 0
+        ' Nothing listens on port 1, so the check that the tick starts fails and changes nothing.
+        Device_Suite.My.MySettings.Default.DownloadServer = "http://127.0.0.1:1"
+        AnswerDialogs(Sub() CallPrivate(New frmMain, "FWTimer_Tick"), "OK")
+        Assert.Equal(1, New Device_Suite.My.MySettings().WebCheckWarning)
+    End Sub
+
 End Class
