@@ -74,11 +74,7 @@ Public Class frmKeypad
             Dim R As MsgBoxResult = MsgBox("You have unsaved changes, would you like to save them now?", vbYesNo)
             If R = vbYes Then DoSave()
         End If
-        frmMain.CloseToolStripMenuItem.Enabled = False
-        frmMain.SaveToolStripMenuItem.Enabled = False
-        frmMain.SaveAsToolStripMenuItem.Enabled = False
-        frmMain.MainCutCopyDisable()
-        frmMain.MainUndoRedoDisable()
+        frmMain.MainProjectDisable()
     End Sub
 
     Private Sub NewProject()

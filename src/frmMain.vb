@@ -1130,6 +1130,17 @@ Public Class frmMain
         RedoToolStripMenuItem.Enabled = False
     End Sub
 
+    ''' <summary>
+    ''' A project window has closed: nothing is left to close, save, cut, copy or undo.
+    ''' </summary>
+    Sub MainProjectDisable()
+        CloseToolStripMenuItem.Enabled = False
+        SaveToolStripMenuItem.Enabled = False
+        SaveAsToolStripMenuItem.Enabled = False
+        MainCutCopyDisable()
+        MainUndoRedoDisable()
+    End Sub
+
     Private Sub KP4VPToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KP4VPToolStripMenuItem.Click
         OpenKP("KP4VP", "Untitled", "")
     End Sub
