@@ -27,6 +27,7 @@ Module Compilers
             bin(i, 1) = 255
         Next
 
+        Try
         While sr.EndOfStream = False
             line = sr.ReadLine
             line = Mid(line, 2)
@@ -47,7 +48,7 @@ Module Compilers
                 addrh = buff(1) 'This is an extended address record. Set high addr
             Else
                 If addr <= 172031 Then
-                    For j = 0 To count / 4 - 1 'This is prgram data record
+                    For j = 0 To Math.Min(count / 4 - 1, (172031 - addr) \ 2) 'This is prgram data record
                         ' Each group of four data bytes fills two words. Bytes 11 22 33 44 give
                         ' word addr = 0x2233 and word addr+1 = 0x0011, and the fourth byte is not
                         ' used.
@@ -60,7 +61,9 @@ Module Compilers
                 End If
             End If
         End While
+        Finally
         sr.Close()
+        End Try
         ConvertHexToBinaryFile = usedarr
     End Function
 End Module
