@@ -175,6 +175,7 @@ Module Helpers
                 str = SearchReturnNames(ii)
                 ' Keeps only the text before the first "/Return". For example, "Input/Return HDMI"
                 ' gives "Input", which pairs with "Input/Request".
+                If InStr(str, "/Return") = 0 Then Continue For
                 str = Mid(str, 1, InStr(str, "/Return") - 1)
                 If str = txt Then
                     ConditionalList(i).ReturnName.Add(SearchReturnNames(ii))
