@@ -136,6 +136,7 @@ Module KPHelpers
 			Dim tmpName = RequestCommandNames(i).Replace("/Request", "")
 			For j = 0 To ReturnCommandNames.Count - 1
 				Dim tmpSearchName As String = ReturnCommandNames(j)
+				If InStr(tmpSearchName, "/Return") = 0 Then Continue For
 				tmpSearchName = Mid(tmpSearchName, 1, InStr(tmpSearchName, "/Return") - 1)
 				If tmpSearchName = tmpName Then
 					ConditionalList(i).ReturnName.Add(ReturnCommandNames(j))
@@ -152,7 +153,7 @@ Module KPHelpers
 		Try
 			'if converts to hex fine, its fine
 			CheckStr = Hex(CheckStr)
-			If value.Text < 255 Then
+			If value.Text <= 255 Then
 				Return True
 			Else
 				value.Text = ""
@@ -279,6 +280,8 @@ ReadData:
 			Return total_lines
 		Catch ex As Exception
 			Return -1
+		Finally
+			FS.Close()
 		End Try
 	End Function
 
@@ -384,7 +387,7 @@ ReadData:
 			'TAB button
 		ElseIf key = 46 Then
 			'"." button
-			If txt.Text = "" Then Return False
+			If txt.Text = "" Then Return True
 			' A dot is rejected right after another dot, or when three are already present.
 			If Mid(txt.Text, txt.Text.Length, 1) = "." Then Return True
 			Dim dot_count As Byte = 0
