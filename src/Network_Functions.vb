@@ -82,6 +82,7 @@ Public Class clsNetworkFunctions
         ' The same port both sends the broadcast and receives replies. If the port is taken, the
         ' worker fails and the Complete handler still clears IsRunning.
         MyUdpClient = New UdpClient(55555)
+        Try
         MyUdpClient.EnableBroadcast = True
 
         Dim sendbytes As [Byte]() = Encoding.ASCII.GetBytes("DSD?")
@@ -120,8 +121,10 @@ Public Class clsNetworkFunctions
                 End If
             End If
         End While
+        Finally
         MyUdpClient.Close()
         MyUdpClient = Nothing
+        End Try
     End Sub
 
     ''' <summary>
@@ -143,6 +146,8 @@ Public Class clsNetworkFunctions
                 MyTcpClients(i) = New TcpClient
             End If
             If Not MyTcpClients(i).Connected Then
+                MyTcpClients(i).Close()
+                MyTcpClients(i) = New TcpClient
                 Socket = i
                 Exit For
             End If
@@ -174,6 +179,7 @@ Public Class clsNetworkFunctions
                 MyTcpClients(index) = Nothing
                 Return True
             Else
+                MyTcpClients(index).Close()
                 Return False
             End If
         Catch ex As Exception
@@ -244,7 +250,7 @@ Public Class clsNetworkFunctions
             Dim RequestStream As Stream = Request.GetRequestStream
             RequestStream.Write(ByteFile, 0, BytesRead)
             ' Sends the request. A non-success status throws, and the method returns False.
-            Request.GetResponse()
+            Request.GetResponse().Close()
             RequestStream.Close()
         Catch ex As Exception
             Return False
