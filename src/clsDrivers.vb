@@ -311,13 +311,16 @@ Public Class clsDrivers
         Dim AllResults As List(Of String)
 
         AllResults = SearchModelInDriverLibrary(Library.RS232, "RS232", Model)
+        If IsNothing(AllResults) Then
+            AllResults = New List(Of String)
+        End If
 
         IRResults = SearchModelInDriverLibrary(Library.IR, "IR", Model)
         IPResults = SearchModelInDriverLibrary(Library.IP, "IP", Model)
-        If IRResults.Count > 0 Then
+        If Not IsNothing(IRResults) AndAlso IRResults.Count > 0 Then
             AllResults = AllResults.Concat(IRResults).ToList
         End If
-        If IPResults.Count > 0 Then
+        If Not IsNothing(IPResults) AndAlso IPResults.Count > 0 Then
             AllResults = AllResults.Concat(IPResults).ToList
         End If
 
