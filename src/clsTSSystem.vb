@@ -71,6 +71,7 @@ Public Class clsTSSystem
                 If (DataEntry.VAL0 And 2) = 2 Then NetworkSettings.AutoPrivate = True
                 NetworkSettings.AutoDNS = False
                 If (DataEntry.VAL0 And 4) = 4 Then NetworkSettings.AutoDNS = True
+                Return True
             Case 2
                 NetworkSettings.IP = DataEntry.ValueBytes
                 Return True
@@ -196,9 +197,9 @@ Public Class clsTSSystem
         'currently only works for the UK
         'gets the index for Europe/London time zone
         Dim timeZone = TimeZoneInfo.FindSystemTimeZoneById("GMT Standard Time")
-        Dim Adjust = TimeZoneInfo.Local.GetAdjustmentRules
-        ' Returns 1 only when the given rule equals the local zone's first rule, otherwise 0.
-        ' Adjust(0) needs at least one local rule, which the caller's length check ensures.
+        Dim Adjust = timeZone.GetAdjustmentRules
+        ' Returns 1 only when the given rule equals the UK zone's first rule, otherwise 0.
+        ' Adjust(0) needs at least one rule in the UK zone.
         If adj.Equals(Adjust(0)) Then
             Return 1
         End If
