@@ -36,14 +36,15 @@ Public Class frmARMProgrammer
             Return False
         End Try
 
-        Dim fSource As IO.FileStream
+        Dim fSource As IO.FileStream = Nothing
+        Try
         If IO.File.Exists(Filename) = False Then GoTo CloseAndExit
         fSource = IO.File.Open(Filename, IO.FileMode.Open)
 
         Dim FWFileAtts As strFWFileAtts
         FWFileAtts = GetFileAttributes(fSource)
 
-        If IsNothing(FWFileAtts) Then
+        If FWFileAtts.Equals(New strFWFileAtts) Then
             MsgBox("Error in file.")
             GoTo CloseAndExit
         End If
@@ -142,7 +143,9 @@ Public Class frmARMProgrammer
                     BytesToTransfer = BytesRemaining
                 End If
 
-                If WriteBytes(ReadOffset, BytesToTransfer, FwData, LocalOffset) = False Then
+                Dim Chunk(BytesToTransfer - 1) As Byte
+                Array.Copy(FwData, LocalOffset, Chunk, 0, BytesToTransfer)
+                If WriteBytes(ReadOffset, BytesToTransfer, Chunk, 0) = False Then
                     MsgBox("Error transferring data.")
                     GoTo CloseAndExit
                 End If
@@ -204,6 +207,13 @@ Public Class frmARMProgrammer
         MsgBox("Update complete.")
         fSource.Close()
         Return True
+        Finally
+            Try
+                If IsNothing(fSource) = False Then fSource.Close()
+                SP.Close()
+            Catch ex As Exception
+            End Try
+        End Try
 
 ' This is the shared failure exit. It closes the file if it was opened, then the port, and always
 ' returns False.
@@ -417,6 +427,7 @@ CloseAndExit:
             Application.DoEvents()
             If SP.BytesToRead <> vInt Then
                 t.Reset()
+                t.Start()
                 vInt = SP.BytesToRead
             End If
         Loop
@@ -536,7 +547,7 @@ CloseAndExit:
         ' accepted.
         Processor = Processor.Replace(" ", "").Replace(vbCr, "")
         ' Set for every processor, before the branch.
-        MemoryModel.BootBaseAddress = &H800000
+        MemoryModel.BootBaseAddress = &H8000000
         If Processor = "STM32F429IIT" Then
             MemoryModel.StartSectorAddress = &H8004000
             MemoryModel.BootUpdateBaseAddress = &H8010000
