@@ -240,6 +240,7 @@ Public Class frmAudio
                 End If
             Catch ex As Exception
                 'Some kinda problem trying to open this port..
+                If sp1.IsOpen Then sp1.Close()
             End Try
 
         Next
@@ -263,6 +264,7 @@ Public Class frmAudio
 
         If Not sp1.IsOpen Then
             tmrQuery.Enabled = False
+            Exit Sub
         End If
 
         If sp1.BytesToRead > 0 Then
