@@ -19,10 +19,10 @@ Public Class frmChecksum
         chkStr = txtChkIn.Text.Replace(" ", "")
         ' Input of only spaces skips the calculation and shows zeros.
         If chkStr <> "" Then
-            ' On any error, the totals reached so far are still shown.
+            ' On any error, a message is shown and the results are cleared.
             Try
                 ' Two hex characters per byte, so 6 characters give indices 0 to 2.
-                ReDim data(CInt(chkStr.Length / 2 - 1))
+                ReDim data(chkStr.Length \ 2 - 1)
                 Hex2Byte(chkStr, data, 0, data.Length)
                 ' perform the checksum calculations
                 For idx = 0 To data.Length - 1
@@ -35,6 +35,11 @@ Public Class frmChecksum
                     If repeatSum > 65535 Then repeatSum = repeatSum - 65536
                 Next
             Catch ex As Exception
+                txtXOR.Text = ""
+                txtSum.Text = ""
+                txtSum2.Text = ""
+                MessageBox.Show(ex.Message)
+                Exit Sub
             End Try
         End If
         ' display results
