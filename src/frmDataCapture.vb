@@ -189,9 +189,9 @@ Public Class frmDataCapture
         End If
 
 
-        ' CInt rounds halves to even, so an odd digit count gives 5 chars → 2 bytes but 7 chars →
-        ' 4 bytes.
-        length = CInt(tcpstr.Length / 2)
+        ' Integer division drops a trailing odd digit, so 5 chars → 2 bytes and 7 chars →
+        ' 3 bytes.
+        length = tcpstr.Length \ 2
         DevPort = DevPort & "L" & length & ":"
         ReDim val(length - 1)
 
@@ -220,6 +220,7 @@ Public Class frmDataCapture
                 ' high byte 3 and low byte 224.
                 If val.Length > 1024 Then
                     MsgBox("Data too long.")
+                    btnTx.Enabled = True
                     CloseSerialPort(sp)
                     Exit Sub
                 End If
@@ -252,6 +253,7 @@ Public Class frmDataCapture
                     If Mid$(buff, 1, 3) = "ACK" Then
                     Else
                         MsgBox("Error communicating with device.")
+                        btnTx.Enabled = True
                         CloseSerialPort(sp)
                         Exit Sub
                     End If
@@ -468,8 +470,13 @@ Skiprx:
         End If
 
         ' One byte per two hex digits, so "0102AB" gives 3 bytes.
-        ReDim tempval(data.Length / 2 - 1)
-        Hex2Byte(data, tempval, 0, tempval.Length)
+        ReDim tempval(data.Length \ 2 - 1)
+        Try
+            Hex2Byte(data, tempval, 0, tempval.Length)
+        Catch ex As Exception
+            MsgBox("Error in data string.")
+            Exit Sub
+        End Try
         Try
             For result As Integer = 1 To count
                 MyStream.Write(tempval, 0, tempval.Length)
