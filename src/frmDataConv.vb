@@ -9,7 +9,7 @@ Public Class frmDataConv
         Dim i As Integer
         Dim ex As Exception
 
-        txtHex.Text = txtHex.Text.Replace(vbCr, "")
+        txtHex.Text = txtHex.Text.Replace(vbCr, "").Replace(vbLf, "")
         s = Replace(txtHex.Text, " ", "")
         txtASCII.Text = ""
         Try
