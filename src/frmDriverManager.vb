@@ -55,12 +55,16 @@ Public Class frmDriverManager
         Else
             'Begin downloading
             webDownload = New WebClient()
-            AddHandler webDownload.DownloadFileCompleted, AddressOf GotDriverPackage
+            AddHandler webDownload.DownloadFileCompleted, Sub(s, ev)
+                                                               CType(s, WebClient).Dispose()
+                                                               GotDriverPackage()
+                                                           End Sub
 
             Try
                 webDownload.DownloadFileAsync(New Uri(frmMain.DriverPackageURL), My.Settings.FirmwareFilePath & "\DSTemp.tmp")
 
             Catch ex As Exception
+                webDownload.Dispose()
                 MsgBox("Error downloading driver package.")
                 Me.Close()
                 btnDriverManagerRefresh.Enabled = True
@@ -515,7 +519,7 @@ NextDriver:
             Else
                 'Find match
                 For i As Integer = 0 To LibDataSerial.Count - 1
-                    If InStr(LibDataSerial(i).Filename, lblFilename.Text) Then
+                    If Mid(LibDataSerial(i).Filename, InStrRev(LibDataSerial(i).Filename, "\") + 1) = lblFilename.Text Then
 
                         'Add models to list
                         For j As Integer = 0 To LibDataSerial(i).Models.Count - 1
@@ -536,7 +540,7 @@ NextDriver:
             Else
                 'Find match
                 For i As Integer = 0 To LibDataIR.Count - 1
-                    If InStr(LibDataIR(i).Filename, lblFilename.Text) Then
+                    If Mid(LibDataIR(i).Filename, InStrRev(LibDataIR(i).Filename, "\") + 1) = lblFilename.Text Then
                         'Add models to list
                         For j As Integer = 0 To LibDataIR(i).Models.Count - 1
                             lstModels.Items.Add(LibDataIR(i).Models(j))
@@ -556,7 +560,7 @@ NextDriver:
             Else
 
                 For i As Integer = 0 To LibDataEthernet.Count - 1
-                    If InStr(LibDataEthernet(i).Filename, lblFilename.Text) Then
+                    If Mid(LibDataEthernet(i).Filename, InStrRev(LibDataEthernet(i).Filename, "\") + 1) = lblFilename.Text Then
                         'Add models to list
                         For j As Integer = 0 To LibDataEthernet(i).Models.Count - 1
                             lstModels.Items.Add(LibDataEthernet(i).Models(j))
@@ -729,6 +733,10 @@ NextDriver:
         Dim FN As String
         For n As Integer = lstInstalledDrivers.SelectedItems.Count - 1 To 0 Step -1
 
+            lblFilename.Text = lstInstalledDrivers.SelectedItems.Item(n).Text
+            lblDriverType.Text = lstInstalledDrivers.SelectedItems.Item(n).SubItems(1).Text
+            Dim oldCount As Integer = DeviceCount
+
             'Delete from library
             FN = ""
             If lblDriverType.Text = "Serial" Then
@@ -737,7 +745,7 @@ NextDriver:
                 Else
                     'Find match
                     For i As Integer = 0 To LibDataSerial.Count - 1
-                        If InStr(LibDataSerial(i).Filename, lblFilename.Text) Then
+                        If Mid(LibDataSerial(i).Filename, InStrRev(LibDataSerial(i).Filename, "\") + 1) = lblFilename.Text Then
 
                             'Match found
                             FN = LibDataSerial(i).Filename
@@ -759,7 +767,7 @@ NextDriver:
 
                     'Find match
                     For i As Integer = 0 To LibDataIR.Count - 1
-                        If InStr(LibDataIR(i).Filename, lblFilename.Text) Then
+                        If Mid(LibDataIR(i).Filename, InStrRev(LibDataIR(i).Filename, "\") + 1) = lblFilename.Text Then
                             'Match found
                             FN = LibDataIR(i).Filename
 
@@ -782,7 +790,7 @@ NextDriver:
 
                     'Find match
                     For i As Integer = 0 To LibDataEthernet.Count - 1
-                        If InStr(LibDataEthernet(i).Filename, lblFilename.Text) Then
+                        If Mid(LibDataEthernet(i).Filename, InStrRev(LibDataEthernet(i).Filename, "\") + 1) = lblFilename.Text Then
                             'Match found
                             FN = LibDataEthernet(i).Filename
 
@@ -811,7 +819,9 @@ NextDriver:
                     End If
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message)
+                DeviceCount = oldCount
+                Continue For
             End Try
             lstInstalledDrivers.SelectedItems.Item(n).Remove()
 
