@@ -53,7 +53,7 @@ Public Class frmGallery
 
                 ' Display Collection Data
                 If OnlineCollection.Count > 0 Then
-                    DisplayAvailableCollections()
+                    Me.Invoke(New MethodInvoker(AddressOf DisplayAvailableCollections))
                 End If
             End If
         Catch ex As Exception
@@ -151,7 +151,7 @@ Public Class frmGallery
             Exit Function
         End If
         Try
-            Dim fl As New IO.StreamWriter(FilePath)
+            Using fl As New IO.StreamWriter(FilePath)
             For Each Collection As strCollectionData In CollectionDataList
                 ' Collections without files are not written, so they disappear on the next load.
                 ' The output format is the one ProcessCollectionData reads back.
@@ -166,6 +166,7 @@ Public Class frmGallery
                 End If
             Next
             fl.Close()
+            End Using
             Return True
         Catch ex As Exception
             Return False
@@ -200,7 +201,12 @@ Public Class frmGallery
                 grpPreviewSingle.Visible = True
                 pbLocalSingle.Image = Nothing
                 If tvwLocalObjectName.Nodes.Count = 1 Then
-                    pbLocalSingle.Image = LoadImageWithLimits(tvwLocalObjectName.Nodes(0).Name, 480, 272)
+                    For Each f As String In IO.Directory.GetFiles(Mid(tvwLocalObjectName.Nodes(0).Name, 4))
+                        If f.Contains("480x272") Then
+                            pbLocalSingle.Image = LoadImageWithLimits(f, 480, 272)
+                            Exit For
+                        End If
+                    Next
                 End If
             Case "Bars"
                 GetLocalFileList(GraphicsFolder & "\Bars\", "BR")
@@ -220,7 +226,7 @@ Public Class frmGallery
                 pbLocalDouble1.Image = Nothing
                 pbLocalDouble2.Image = Nothing
                 If tvwLocalObjectName.Nodes.Count = 1 Then
-                    LoadSwitchImage(tvwLocalObjectName.Nodes(0).Name)
+                    LoadButtonImage(tvwLocalObjectName.Nodes(0).Name)
                 End If
             Case "Indicators"
                 GetLocalFileList(GraphicsFolder & "\Indicators\", "IN")
@@ -348,9 +354,12 @@ Public Class frmGallery
     End Sub
     Public Function LoadImageWithLimits(File As String, MaxX As Integer, MaxY As Integer) As Bitmap
         Try
-            Dim fs As New IO.FileStream(File, IO.FileMode.Open, IO.FileAccess.Read)
-            Dim img As Bitmap = Image.FromStream(fs)
-            fs.Close()
+            Dim img As Bitmap
+            Using fs As New IO.FileStream(File, IO.FileMode.Open, IO.FileAccess.Read)
+                Using tmp As Image = Image.FromStream(fs)
+                    img = New Bitmap(tmp)
+                End Using
+            End Using
             Dim newBmp As Bitmap = img
             If img.Width > MaxX Then
                 ' Aspect ratio is kept. VB "/" divides as floating point and the result is rounded
@@ -359,6 +368,7 @@ Public Class frmGallery
                 newBmp = New Bitmap(MaxX, newHeight)
                 Dim g2 As Graphics = Graphics.FromImage(newBmp)
                 g2.DrawImage(img, 0, 0, newBmp.Width, newBmp.Height)
+                g2.Dispose()
             End If
             If newBmp.Height > MaxY Then
                 ' This uses the original image's ratio, so a 200x400 image with limits 230x190
@@ -367,6 +377,7 @@ Public Class frmGallery
                 img = New Bitmap(newWidth, MaxY)
                 Dim g2 As Graphics = Graphics.FromImage(img)
                 g2.DrawImage(newBmp, 0, 0, img.Width, img.Height)
+                g2.Dispose()
                 Return img
             Else
                 Return newBmp
@@ -413,13 +424,13 @@ Public Class frmGallery
         Dim files() As String = IO.Directory.GetFiles(imagefolder)
         pbLocalDouble1.Image = Nothing
         pbLocalDouble2.Image = Nothing
-        ' Matching is a substring test on the full path. When several files match, the last one
-        ' listed wins.
+        ' Matching is a substring test; the On test uses only the file name and skips names
+        ' containing "off". When several files match, the last one listed wins.
         For Each f As String In files
             If f.Contains("off") Then
                 pbLocalDouble1.Image = LoadImageWithLimits(f, pbLocalDouble1.Width, pbLocalDouble1.Height)
             End If
-            If f.Contains("on") Then
+            If IO.Path.GetFileName(f).Contains("on") AndAlso Not IO.Path.GetFileName(f).Contains("off") Then
                 pbLocalDouble2.Image = LoadImageWithLimits(f, pbLocalDouble2.Width, pbLocalDouble2.Height)
             End If
         Next
@@ -447,9 +458,9 @@ Public Class frmGallery
         Dim file As String = tvwLocalObjectName.SelectedNode.Name
         If file = "" Then Exit Sub
 
-        ' Strips the 3-character type prefix to get the folder, which is then deleted with all its
-        ' contents.
-        file = Mid(file, 4)
+        ' Strips the 3-character type prefix, when present, to get the folder, which is then
+        ' deleted with all its contents. Category nodes already hold the bare folder path.
+        If Mid(file, 3, 1) = "_" Then file = Mid(file, 4)
         IO.Directory.Delete(file, True)
         tvwLocalObjectName.SelectedNode.Remove()
         tvwLocalObjectName.SelectedNode = Nothing
@@ -561,7 +572,8 @@ Public Class frmGallery
 
             lstInstalledCollections.Items.Add(ColToAdd.CollectionName)
         Catch ex As Exception
-
+            MsgBox(ex.Message)
+            Exit Sub
         End Try
         bGraphicsChanged = True
     End Sub
@@ -671,7 +683,7 @@ Public Class frmGallery
                 pbCollectionPreview.Image = PreviewImage
             Else
                 Dim fs As New IO.FileStream(FilePath, IO.FileMode.Open, IO.FileAccess.Read)
-                pbCollectionPreview.Image = Image.FromStream(fs)
+                pbCollectionPreview.Image = New Bitmap(Image.FromStream(fs))
                 fs.Close()
             End If
         Catch ex As Exception
