@@ -27,10 +27,17 @@ Public Class frmLibrary
     End Sub
 
     ''' <summary>
-    ''' Only the window position is kept here. The unsaved-changes prompt is in btnClose_Click and
-    ''' does not run for other ways of closing.
+    ''' Keeps the window position. A user close with unsaved changes asks first; btnClose_Click
+    ''' asks before closing and clears the flag.
     ''' </summary>
     Private Sub frmLibrary_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If bSaveChanges AndAlso e.CloseReason = CloseReason.UserClosing Then
+            Dim r As MsgBoxResult = MsgBox("You have unsaved changes, are you sure you wish to close?", MsgBoxStyle.YesNo)
+            If r = MsgBoxResult.No Then
+                e.Cancel = True
+                Exit Sub
+            End If
+        End If
         My.Settings.LibraryTop = Me.Top
         My.Settings.LibraryLeft = Me.Left
     End Sub
@@ -279,12 +286,11 @@ Public Class frmLibrary
         Dim idx As Integer = -1
 
         If cboProtocol.Text = "Serial" Then
-            ' Matches the model name across all drivers of the protocol, not only the chosen
-            ' manufacturer. Exit For leaves only the inner loop, so the last driver listing the
-            ' model is shown.
+            ' Matches the model name among drivers of the chosen manufacturer. Exit For leaves
+            ' only the inner loop, so the last driver listing the model is shown.
             For j = 0 To LibDataSerial.Length - 1
                 For k = 0 To LibDataSerial(j).Models.Count - 1
-                    If LibDataSerial(j).Models(k) = lstModels.SelectedItem Then
+                    If LibDataSerial(j).Models(k) = lstModels.SelectedItem AndAlso LibDataSerial(j).Manufacturer = cboManufacturer.Text Then
                         idx = j
                         Exit For
                     End If
@@ -320,7 +326,7 @@ Public Class frmLibrary
         ElseIf cboProtocol.Text = "IR" Then
             For j = 0 To LibDataIR.Length - 1
                 For k = 0 To LibDataIR(j).Models.Count - 1
-                    If LibDataIR(j).Models(k) = lstModels.SelectedItem Then
+                    If LibDataIR(j).Models(k) = lstModels.SelectedItem AndAlso LibDataIR(j).Manufacturer = cboManufacturer.Text Then
                         idx = j
                         Exit For
                     End If
@@ -343,7 +349,7 @@ Public Class frmLibrary
         ElseIf cboProtocol.Text = "Ethernet" Then
             For j = 0 To LibDataEthernet.Length - 1
                 For k = 0 To LibDataEthernet(j).Models.Count - 1
-                    If LibDataEthernet(j).Models(k) = lstModels.SelectedItem Then
+                    If LibDataEthernet(j).Models(k) = lstModels.SelectedItem AndAlso LibDataEthernet(j).Manufacturer = cboManufacturer.Text Then
                         idx = j
                         Exit For
                     End If
@@ -525,6 +531,7 @@ Public Class frmLibrary
         If bSaveChanges Then
             Dim r As MsgBoxResult = MsgBox("You have unsaved changes, are you sure you wish to close?", MsgBoxStyle.YesNo)
             If r = MsgBoxResult.No Then Exit Sub
+            bSaveChanges = False
         End If
         Try
             Me.Close()
@@ -711,15 +718,20 @@ Public Class frmLibrary
                     My.Computer.FileSystem.CreateDirectory(CurrentFilePath)
                 Catch ex As Exception
                     MsgBox("Error creating new directory.  Make sure the manufacturer name does not create illegal file characters.")
+                    CurrentFilePath = ""
+                    Exit Sub
                 End Try
 
             End If
-            ' The file name is taken back out of lblFilename as the text after its last space.
-            CurrentFilePath = CurrentFilePath & Mid(lblFilename.Text, InStrRev(lblFilename.Text, " ") + 1)
+            ' The file name is taken back out of lblFilename as the text after its "= ".
+            CurrentFilePath = CurrentFilePath & Mid(lblFilename.Text, InStr(lblFilename.Text, "=") + 2)
             ' Dir returns "" when the file does not exist.
             If Dir(CurrentFilePath) <> "" Then
                 Dim r As MsgBoxResult = MsgBox("File already exisits, overwrite?", MsgBoxStyle.YesNo)
-                If r = MsgBoxResult.No Then Exit Sub
+                If r = MsgBoxResult.No Then
+                    CurrentFilePath = ""
+                    Exit Sub
+                End If
             End If
 
         End If
@@ -995,7 +1007,7 @@ Public Class frmLibrary
                     ' go.
                     System.Threading.Thread.Sleep(250)
                     ReDim rxbuff(Serial2.BytesToRead - 1)
-                    Serial2.Read(rxbuff, 0, Serial2.BytesToRead)
+                    Serial2.Read(rxbuff, 0, rxbuff.Length)
 
                     btstr = ""
                     ' Each two bytes become one four-digit group and a space. cmdstr is replaced,
@@ -1047,6 +1059,7 @@ Public Class frmLibrary
             Dim bursts As New List(Of Integer)
             Dim carrier As Integer
             Dim burstsignal As Integer
+            Dim leftover As New List(Of Byte)
 
             While Not DataEnd
 
@@ -1060,6 +1073,15 @@ Public Class frmLibrary
                     Serial2.Read(rxbuff, 0, bytestoread)
                     If SuperUser Then
                         txBuff.Add(Converters.ByteArray2HexString(rxbuff, 0, bytestoread))
+                    End If
+                    ' A record left incomplete by the previous chunk is placed ahead of this one.
+                    Dim datalen As Integer = leftover.Count + bytestoread
+                    If leftover.Count > 0 Then
+                        Dim merged(datalen) As Byte
+                        leftover.CopyTo(merged)
+                        Array.Copy(rxbuff, 0, merged, leftover.Count, bytestoread)
+                        rxbuff = merged
+                        leftover.Clear()
                     End If
 
                     If Validstart Then
@@ -1108,7 +1130,7 @@ Public Class frmLibrary
                     End If
 
 ' Each burst record is a 2-byte width, then a 2- or 4-byte signal, high byte first. bytesProcessed
-' restarts at 0 for every chunk read, so each later chunk must begin on a record boundary.
+' restarts at 0 for every chunk read, and an incomplete record at the end of a chunk waits in leftover.
 HL:                 Dim width As Integer = rxbuff(bytesProcessed) * 256 + rxbuff(bytesProcessed + 1)
                     burstslengths.Add(width)
                     bytesProcessed += 2
@@ -1145,8 +1167,13 @@ HL:                 Dim width As Integer = rxbuff(bytesProcessed) * 256 + rxbuff
                         End If
                     End If
 
-CY:                 If bytesProcessed < bytestoread Then
-                        GoTo HL
+CY:                 If bytesProcessed < datalen Then
+                        If datalen - bytesProcessed >= 2 + signal * 2 Then
+                            GoTo HL
+                        End If
+                        For i As Integer = bytesProcessed To datalen - 1
+                            leftover.Add(rxbuff(i))
+                        Next
                     End If
                 End If
 
@@ -1341,35 +1368,48 @@ X:
     End Sub
 
     Private Sub btnNew_Click(sender As Object, e As EventArgs) Handles btnNew.Click
-        ' An empty path makes SaveLibraryFile build a new one.
-        CurrentFilePath = ""
+        If bSaveChanges Then
+            Dim r As MsgBoxResult = MsgBox("You have unsaved changes to this driver file, would you like to save them now?", MsgBoxStyle.YesNo)
+            If r = MsgBoxResult.Yes Then
+                SaveLibraryFile()
+            End If
+        End If
         Dim mfr As String = InputBox("Enter manufacturer's name.", "New Driver")
         If mfr = "" Then Exit Sub
+        ' An empty path makes SaveLibraryFile build a new one.
+        CurrentFilePath = ""
         Dim codeset As Integer = 1
 
         ' Starts at 1 and steps up each time a driver of this manufacturer, in any protocol, has
-        ' the current number. Codesets 1 then 2 give 3.
-        For j = 0 To LibDataSerial.Length - 1
-            If LibDataSerial(j).Manufacturer = mfr Then
-                If LibDataSerial(j).Codeset = codeset Then
-                    codeset = codeset + 1
+        ' the current number, repeating until no driver has it. Codesets 1 then 2 give 3.
+        Dim taken As Boolean = True
+        Do While taken
+            taken = False
+            For j = 0 To LibDataSerial.Length - 1
+                If LibDataSerial(j).Manufacturer = mfr Then
+                    If LibDataSerial(j).Codeset = codeset Then
+                        codeset = codeset + 1
+                        taken = True
+                    End If
                 End If
-            End If
-        Next
-        For j = 0 To LibDataIR.Length - 1
-            If LibDataIR(j).Manufacturer = mfr Then
-                If LibDataIR(j).Codeset = codeset Then
-                    codeset = codeset + 1
+            Next
+            For j = 0 To LibDataIR.Length - 1
+                If LibDataIR(j).Manufacturer = mfr Then
+                    If LibDataIR(j).Codeset = codeset Then
+                        codeset = codeset + 1
+                        taken = True
+                    End If
                 End If
-            End If
-        Next
-        For j = 0 To LibDataEthernet.Length - 1
-            If LibDataEthernet(j).Manufacturer = mfr Then
-                If LibDataEthernet(j).Codeset = codeset Then
-                    codeset = codeset + 1
+            Next
+            For j = 0 To LibDataEthernet.Length - 1
+                If LibDataEthernet(j).Manufacturer = mfr Then
+                    If LibDataEthernet(j).Codeset = codeset Then
+                        codeset = codeset + 1
+                        taken = True
+                    End If
                 End If
-            End If
-        Next
+            Next
+        Loop
 
         lblCodeset.Text = "Codeset = " & (codeset)
         ' E.g. "Acme_3.dsl". SaveLibraryFile reads this name back from the label.
