@@ -28,7 +28,9 @@ Public Class frmMain
     ''' </summary>
     Private Sub OpenToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenDriverToolStripMenuItem1.Click
         If LibraryOpen Then
-            frmLibrary.BringToFront()
+            For Each childForm As Form In MdiChildren
+                If TypeOf childForm Is frmLibrary Then childForm.BringToFront()
+            Next
             Exit Sub
         End If
         Dim FileMenu As New frmLibrary
@@ -36,10 +38,10 @@ Public Class frmMain
         ' A stored top of 0 is treated as "never saved" and the window is centred. A window saved
         ' at top 0 is also centred.
         If My.Settings.LibraryTop <> 0 Then
-            frmLibrary.Top = My.Settings.LibraryTop
-            frmLibrary.Left = My.Settings.LibraryLeft
+            FileMenu.Top = My.Settings.LibraryTop
+            FileMenu.Left = My.Settings.LibraryLeft
         Else
-            frmLibrary.StartPosition = FormStartPosition.CenterScreen
+            FileMenu.StartPosition = FormStartPosition.CenterScreen
         End If
         FileMenu.Show()
         LibraryOpen = True
@@ -221,6 +223,7 @@ Public Class frmMain
     ''' Dispatches by form Name; a child with any other name makes Save do nothing.
     ''' </summary>
     Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem.Click
+        If Me.ActiveMdiChild Is Nothing Then Exit Sub
         Select Case Me.ActiveMdiChild.Name
             Case "frmKeypad"
                 CType(Me.ActiveMdiChild, frmKeypad).DoSave()
