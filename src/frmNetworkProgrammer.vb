@@ -17,6 +17,7 @@ Public Class frmNetworkProgrammer
     Private ListChanged As Boolean
     Private ListFilename As String
     Private ActiveConnections() As Boolean = New Boolean(0) {}
+    Private ActiveLock As New Object
 
     Private Transferring As Boolean = False
     Private UploadIP As String = ""
@@ -69,6 +70,12 @@ Public Class frmNetworkProgrammer
         ' Make sure we aren't sending out a program.
         If Transferring Then
             ' Check activeconnections to see if anthing is still active
+
+            ' A worker that has been started but has not yet marked its slot keeps the
+            ' transfer open.
+            If ThreadIndex <> -1 Then
+                Exit Sub
+            End If
 
             For i As Integer = 0 To ActiveConnections.Count - 1
                 ' While any worker slot is still true, the tick ends here, which also pauses
@@ -700,7 +707,7 @@ Finished:
 
         ' Reads and loads project data from newfilename
         Try
-            Dim sr As New System.IO.StreamReader(newfilename)
+            Using sr As New System.IO.StreamReader(newfilename)
             Dim RX As String
             Dim index As Integer
 
@@ -737,6 +744,7 @@ Finished:
             End While
 
             sr.Close()
+            End Using
 
             ListFilename = newfilename
         Catch ex As Exception
@@ -875,6 +883,9 @@ Finished:
                 fs.Read(tfData, 0, fs.Length)
                 fs.Close()
             Catch ex As Exception
+                If msg Then
+                    MsgBox("Unable to read the selected project file.")
+                End If
                 Return False
             End Try
         End If
@@ -978,10 +989,10 @@ SettingsFound:
         If IPAddressType = 2 Then
             ' If not set take the default one from the data
             If txtIP8.Text = "" Then
-                txtIP5.Text = tfData(IPAddressMarker + 2)
-                txtIP6.Text = tfData(IPAddressMarker + 3)
-                txtIP7.Text = tfData(IPAddressMarker + 4)
-                txtIP8.Text = tfData(IPAddressMarker + 5)
+                txtIP5.Text = tfData(IPAddressMarker + 0)
+                txtIP6.Text = tfData(IPAddressMarker + 1)
+                txtIP7.Text = tfData(IPAddressMarker + 2)
+                txtIP8.Text = tfData(IPAddressMarker + 3)
             End If
             'Check if there are too many to fit
             If CDbl(txtIP8.Text) + count > 254 Then
@@ -1036,7 +1047,9 @@ SettingsFound:
         If myindex >= ActiveConnections.Count Then
             ' Slots are grown on demand, so ActiveConnections always covers the highest list index
             ' started so far.
-            ReDim Preserve ActiveConnections(myindex)
+            SyncLock ActiveLock
+                ReDim Preserve ActiveConnections(myindex)
+            End SyncLock
         End If
         ' Set before the launcher is released, so tmrUpdate sees this slot as busy until the
         ' worker clears it.
@@ -1054,7 +1067,9 @@ SettingsFound:
         If SocketHandle = -1 Then
             ' Connect Failed
             UpdateProgramList(myindex, 5, "Failed to connect")
-            ActiveConnections(myindex) = False
+            SyncLock ActiveLock
+                ActiveConnections(myindex) = False
+            End SyncLock
             Exit Sub
         End If
 
@@ -1176,7 +1191,9 @@ Finish:
                 UpdateProgramList(myindex, 5, "Download Failed")
         End Select
 
-        ActiveConnections(myindex) = False
+        SyncLock ActiveLock
+            ActiveConnections(myindex) = False
+        End SyncLock
     End Sub
 
     Private Sub btnClearList_Click(sender As Object, e As EventArgs) Handles btnClearList.Click
@@ -1765,7 +1782,7 @@ DoFail:
                 save = save & padding & ProgramList(i).MAC
                 padding = Space(38 - save.Length)
                 save = save & padding & ProgramList(i).ProductName
-                padding = Space(53 - save.Length)
+                padding = Space(Math.Max(0, 53 - save.Length))
                 save = save & padding & ProgramList(i).DeviceLabel
                 sw.WriteLine(save)
             Next
