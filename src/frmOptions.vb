@@ -18,7 +18,7 @@ Public Class frmOptions
     Private Sub btnChangeLibraryPath_Click(sender As Object, e As EventArgs) Handles btnChangeLibraryPath.Click
         ' Text typed into the box is never stored; it only sets where the picker opens.
         FolderBrowserDialog1.SelectedPath = txtLibraryPath.Text
-        FolderBrowserDialog1.ShowDialog()
+        If FolderBrowserDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
         ' An empty selection leaves the stored folder as it was.
         If FolderBrowserDialog1.SelectedPath = "" Then
             Exit Sub
@@ -29,7 +29,7 @@ Public Class frmOptions
 
     Private Sub btnChangeProjectPath_Click(sender As Object, e As EventArgs) Handles btnChangeProjectPath.Click
         FolderBrowserDialog1.SelectedPath = txtProjectPath.Text
-        FolderBrowserDialog1.ShowDialog()
+        If FolderBrowserDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
         If FolderBrowserDialog1.SelectedPath = "" Then
             Exit Sub
         End If
