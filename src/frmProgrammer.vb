@@ -264,6 +264,7 @@ Public Class frmProgrammer
                 CType(frmMain.OpenForm, frmKeypad).TestKeypadFWValid(lblDeviceFirmware.Text, fw)
             Else
                 MsgBox("Nothing to program.")
+                Timer1.Enabled = True
                 Exit Sub
             End If
         Else
@@ -274,6 +275,7 @@ Public Class frmProgrammer
         End If
         If fw <> "" Then
             MsgBox(fw)
+            Timer1.Enabled = True
             Exit Sub
         End If
         Dim i As Integer
@@ -288,10 +290,12 @@ Public Class frmProgrammer
             ' confirmation, and only when both the file and the device are KP products.
             If InStr(GetProductText(y(5)), "KP") <> 0 And SerialDevices(x).ProductName.Contains("KP") Then
                 If MsgBox("This is not a " & SerialDevices(x).ProductName & " program file, continue anyway?", vbYesNoCancel) <> vbYes Then
+                    Timer1.Enabled = True
                     Exit Sub
                 End If
             Else
                 MsgBox("This is not a " & SerialDevices(x).ProductName & " program file.")
+                Timer1.Enabled = True
                 Exit Sub
             End If
         End If
@@ -422,6 +426,7 @@ Error_transferring_data:
         MsgBox("Error transferring data, makes sure USB cable is connected and try again.")
 NoComms:
         frmTransfer.Close()
+        Timer1.Enabled = True
 
     End Sub
 
@@ -581,7 +586,7 @@ NoComms:
         Dim x As Integer
         If SerialDevices.Count > 0 Then
             For x = 0 To SerialDevices.Count - 1
-                If SerialDevices(x).ProductCode <> -1 Then currentCount = currentCount + 1
+                If SerialDevices(x).ProductCode > 0 And Products.DisplayProductInProgrammerList(SerialDevices(x).ProductCode) Then currentCount = currentCount + 1
             Next
         End If
         If SerialDevicesChanged = True Or CurrentNodeCount <> currentCount Then
@@ -615,6 +620,7 @@ NoComms:
         Dim ReturnData As String
         Dim SD As structSerialDevices
         Dim SentData As String = InputBox("Enter new device name (max 16 characters).")
+        If SentData = "" Then Exit Sub
         ' Names are cut to 16 characters. The shown name drops the "PDN:" prefix.
         If SentData.Length > 16 Then SentData = Mid(SentData, 1, 16)
         x = tvwDevices.SelectedNode.Name
@@ -662,7 +668,7 @@ NoComms:
 
         If tvwDevices.Nodes.Count = 0 Then Exit Sub
         If tvwDevices.Nodes.Count = 1 Then
-            If tvwDevices.Nodes(0).Name = "EmptyList" Then Exit Sub
+            If tvwDevices.Nodes(0).Name = "EMPTY" Then Exit Sub
         End If
         If tvwDevices.SelectedNode.Name = "" Then Exit Sub
 
@@ -683,11 +689,13 @@ NoComms:
             ARMFirmware.Show()
             Newfirmware = ARMFirmware.ProgramDeviceFrimwareViaSerial(SerialDevices(tvwDevices.SelectedNode.Name).ComPort, lblDevice.Text, ofd1.FileName)
             ARMFirmware.Close()
+            btnRefresh.Enabled = True
             Exit Sub
         Else
             ' File names containing KPEM are refused here.
             If InStr(ofd1.FileName, "KPEM") <> 0 Then
                 MsgBox("You must use the network programmer to perform this update.")
+                btnRefresh.Enabled = True
                 Exit Sub
             End If
         End If
@@ -759,7 +767,7 @@ NoComms:
                 ' or on RC1.
                 If FWtext = "KPxx2" Then 'KPxx FW v1.08 or later
                     'FW version is v1.08 or later
-                    If lblDeviceFirmware.Text < "1.08" Then
+                    If lblDeviceFirmware.Text.Replace("v", "") < "1.08" Then
                         MsgBox("You must upgrade to v1.08 before upgrading any further.")
                         fs.Close()
                         btnUpdate.Enabled = 1 '.True
@@ -778,7 +786,7 @@ NoComms:
                     End If
                 End If
 
-                If lblDevice.Text = "KPxx" Or FWtext = "KPxx" And lblDeviceFirmware.Text.Replace("v", "") > "1.07" Then
+                If (lblDevice.Text = "KPxx" Or FWtext = "KPxx") And lblDeviceFirmware.Text.Replace("v", "") > "1.07" Then
                     MsgBox("The system cannot be downgraded to this level.")
                     fs.Close()
                     tvwDevices.SelectedNode = Nothing
@@ -824,6 +832,7 @@ NoComms:
         Bcmd = {Asc("E"), Asc("R"), Asc("M"), Asc(":"), &H18, 0, 0}
         If flag = 1 Then Bcmd(4) = &H1C
         For i = 1 To 4
+            Rtnstr = ""
             SendByte(serial1, Bcmd, 7, Rtnstr, 1000) ' Send command
             If Rtnstr <> "ACK" Then GoTo Problem_uploading_firmware
             Bcmd(4) = Bcmd(4) + 1
@@ -883,11 +892,13 @@ NoComms:
             Bcmd(w) = 0
         Next w
         Bcmd(23) = x
+        Rtnstr = ""
         SendByte(serial1, Bcmd, 24, Rtnstr, 1000)
         If Rtnstr <> "ACK" Then GoTo Problem_uploading_firmware
         GoTo TransferComplete
 
 Problem_uploading_firmware:
+        fs.Close()
         MsgBox("Error uploading firmware.")
         frmTransfer.Close()
         Timer1.Enabled = True
@@ -953,6 +964,7 @@ TransferComplete:
 
         'Ok now save the bin file
         sfd1.Filter = "bin files|*.bin"
+        sfd1.FileName = ""
         sfd1.InitialDirectory = My.Settings.FirmwareFilePath
         sfd1.ShowDialog()
 
@@ -1153,7 +1165,12 @@ TransferComplete:
                     Application.DoEvents()
                 End While
             Catch ex As Exception
+                Try
+                    If serial1.IsOpen Then serial1.Close()
+                Catch ex2 As Exception
 
+                End Try
+                MsgBox("Self test could not be completed.")
             End Try
         End If
     End Sub
@@ -1261,7 +1278,7 @@ TransferComplete:
                 serial1.Open()
             Catch ex As Exception
                 MsgBox("Unable to open communications port.")
-                Exit Sub
+                GoTo 1
             End Try
 
             'Erase the memory
@@ -1312,19 +1329,19 @@ Retry_Erase_Page:
                     MsgBox(ex.Message)
                     GoTo FirmwareProgramError
                 End Try
+                If GetSerialString(3, Bcmd, 500) <> "ACK" Then
+                    i = i + 1
+                    If i < (RecMaxRetries) Then GoTo Retry_Erase_Page
+                    GoTo GemEraseError
+                End If
                 ' The erase address is stepped by 4 in byte 4, with a carry into byte 3 after 252.
-                ' For example, 00 F8 becomes 00 FC and then 01 00. The step happens before the
+                ' For example, 00 F8 becomes 00 FC and then 01 00. The step happens after the
                 ' reply is read.
                 If AAcmdbuf(4) = 252 Then
                     AAcmdbuf(4) = 0
                     AAcmdbuf(3) = AAcmdbuf(3) + 1
                 Else
                     AAcmdbuf(4) = AAcmdbuf(4) + 4
-                End If
-                If GetSerialString(3, Bcmd, 500) <> "ACK" Then
-                    i = i + 1
-                    If i < (RecMaxRetries) Then GoTo Retry_Erase_Page
-                    GoTo GemEraseError
                 End If
             Next Sector
 
