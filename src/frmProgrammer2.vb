@@ -185,6 +185,8 @@ BadIP:
                             SerialDevices(p).Product = Mid(Data, 5).Replace(vbCr, "")
                             SerialDevices(p).ComPort.Write("FW?")
                             AnyResponses = True
+                        Else
+                            SerialDevices(p).ComPort.Close()
                         End If
                     Else
                         SerialDevices(p).ComPort.Close()
@@ -214,6 +216,8 @@ BadIP:
                             SerialDevices(p).Firmware = Mid(Data, 4).Replace(vbCr, "")
                             SerialDevices(p).ComPort.Write("DN?")
                             AnyResponses = True
+                        Else
+                            SerialDevices(p).ComPort.Close()
                         End If
                     Else
                         SerialDevices(p).ComPort.Close()
@@ -279,7 +283,7 @@ BadIP:
             NewProduct.Nodes.Add(NewPort)
             NewProduct.Expand() 'Keep this node expanded
 
-            If Port = SelectedDeviceLocation Then tvwDiscovered.SelectedNode = NewPort 'This is the device we want to program
+            If Port = "USB - " & SelectedDeviceLocation OrElse Port = "IP - " & SelectedDeviceLocation Then tvwDiscovered.SelectedNode = NewPort 'This is the device we want to program
         End If
     End Sub
 
