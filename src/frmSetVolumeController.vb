@@ -7,7 +7,7 @@ Option Explicit On
 Public Class frmSetVolumeController
     Public GotRotary As Boolean
     Public ButtonCount As Byte
-    Public Cancelled As Boolean = False
+    Public Cancelled As Boolean = True
 
     Private Sub frmSetVolumeController_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Setting Checked here fires the CheckedChanged handlers, so the OK and combo states are
