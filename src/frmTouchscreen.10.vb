@@ -444,7 +444,7 @@ Partial Public Class frmTouchscreen
     ''' Encodes the current selection as one script step. Multi-byte numbers are stored most
     ''' significant byte first: BitConverter yields little-endian bytes on Windows, hence the
     ''' reversals. Returns False when there is no script, no encoding for the ID, missing input, or
-    ''' AddToEventScript refuses. The text conversions are not guarded and throw on bad input.
+    ''' AddToEventScript refuses. Delay text that cannot be converted also returns False.
     ''' </summary>
     Public Function AddEventScriptEntry() As Boolean
         Dim TD As TSScriptData
@@ -505,7 +505,11 @@ Partial Public Class frmTouchscreen
                 ' ObjectStuff is 16-bit, so this gives 2 bytes.
                 D32 = BitConverter.GetBytes(ObjectStuff)
                 Array.Reverse(D32)
-                DelayStuff = CType(txtActionDelayTime.Text, UInt32)
+                Try
+                    DelayStuff = CType(txtActionDelayTime.Text, UInt32)
+                Catch ex As Exception
+                    Return False
+                End Try
                 D16 = BitConverter.GetBytes(DelayStuff)
                 Array.Reverse(D16)
                 ' Layout is 2-byte object, 4-byte interval, then 1-byte unit. Object 5, interval
@@ -519,8 +523,12 @@ Partial Public Class frmTouchscreen
                 ' Layout is unit, then time high and low. 500 with unit 0 gives 00 01 F4.
                 TD.Data = New Byte(2) {}
                 TD.Data(0) = cboActionDelayUnit.SelectedIndex
-                ' The text must be 0 to 65535 or the conversion throws.
-                DelayTime = CType(txtActionDelayTime.Text, UInt16)
+                ' Text that is not 0 to 65535 refuses the step.
+                Try
+                    DelayTime = CType(txtActionDelayTime.Text, UInt16)
+                Catch ex As Exception
+                    Return False
+                End Try
                 Btemp = BitConverter.GetBytes(DelayTime)
                 TD.Data(1) = Btemp(1)
                 TD.Data(2) = Btemp(0)
