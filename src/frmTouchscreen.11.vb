@@ -372,9 +372,9 @@ Partial Public Class frmTouchscreen
                 ' The first command's length is in bytes 5 and 6, the second's in bytes 7 and 8,
                 ' and the first command starts at byte 9.
                 Command1 = GetHexStringFromByteList(Temp, 9, CType((SData(5) * 256) + SData(6), UInt16))
-                ' The offset of the second command is taken from the length of the returned string
-                ' Command1.
-                StartLocation = CType(9 + Command1.Length, UInt16)
+                ' The offset of the second command is taken from the byte length of the first
+                ' command.
+                StartLocation = CType(9 + (SData(5) * 256) + SData(6), UInt16)
                 Temp = SData.ToList
                 Command2 = GetHexStringFromByteList(Temp, StartLocation, CType((SData(7) * 256) + SData(8), UInt16))
 
