@@ -131,6 +131,7 @@ Partial Public Class frmTouchscreen
         frm.ShowDialog()
 
         LastProgrammed = frm.SelectedDeviceLocation
+        frm.Dispose()
 
     End Sub
 
