@@ -193,13 +193,18 @@ Partial Public Class frmTouchscreen
 
 		CheckSelectedEventFontSize()
 	End Sub
+	Private SelectedEventFont As Font
 	Sub CheckSelectedEventFontSize()
 		Dim fontsize As Single = 8.25
 		lblSelectedEvent.Font = lblScriptActions.Font
-		While lblSelectedEvent.PreferredWidth > lblSelectedEvent.Width
+		If SelectedEventFont IsNot Nothing Then SelectedEventFont.Dispose()
+		SelectedEventFont = Nothing
+		While lblSelectedEvent.PreferredWidth > lblSelectedEvent.Width AndAlso fontsize > 0.25
 			fontsize -= 0.25
 			Dim f As New Font(lblSelectedEvent.Font.FontFamily, fontsize, FontStyle.Bold)
 			lblSelectedEvent.Font = f
+			If SelectedEventFont IsNot Nothing Then SelectedEventFont.Dispose()
+			SelectedEventFont = f
 		End While
 	End Sub
 	Sub SetModelData()
@@ -229,9 +234,9 @@ Partial Public Class frmTouchscreen
 	''' <param name="fn"></param>
 	''' <remarks></remarks>
 	Sub LoadData(fn As String)
+		Dim iSR As FileStream = Nothing
 		Try
 			bLoading = True
-			Dim iSR As FileStream
 			Dim ds As clsTSDataFileEntry
 			Dim MV As Boolean
 			Dim Rsp As String
@@ -302,6 +307,7 @@ Partial Public Class frmTouchscreen
 			End If
 			bLoading = False
 		Catch ex As Exception
+			If iSR IsNot Nothing Then iSR.Dispose()
 			MsgBox(ex.Message)
 		End Try
 	End Sub
@@ -321,6 +327,7 @@ Partial Public Class frmTouchscreen
 			My.Computer.FileSystem.DeleteFile(fn)
 		End If
 		SW = File.OpenWrite(fn)
+		Try
 		'the first data MUST be the Model type
 		ds = TSSystem.EncodeModelHeader(TSModel)
 		SW.Write(ds.Header, 0, 10)
@@ -349,7 +356,9 @@ Partial Public Class frmTouchscreen
 		TSFileName = Mid(fn, InStrRev(fn, "\") + 1)
 		TSFilePath = fn
 		Me.Text = TSFileName
-		SW.Close()
+		Finally
+			SW.Close()
+		End Try
 		bChanges = False
 	End Sub
 	'write the data
