@@ -205,6 +205,7 @@ Partial Public Class frmTouchscreen
             For I As Integer = 0 To CurrentPage.Objects.Count - 1
                 Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(Page)
                 Dim Image As New Bitmap(1, 1)
+                Dim Placeholder As Bitmap = Image
 
                 Dim ObjectStruct As TSObjectStruct
                 ObjectStruct = CurrentPage.Objects(I)
@@ -226,9 +227,12 @@ Partial Public Class frmTouchscreen
                         Image = MakeBarImage(GetImage(Images, ObjectProperties.Image1ID), _
                                              GetImage(Images, ObjectProperties.Image2ID), _
                                              emptyImage)
+                        emptyImage.Dispose()
                     End If
 
-                    Image = New Bitmap(Image, ObjectProperties.Width, ObjectProperties.Height)
+                    Dim BarImage As Bitmap = Image
+                    Image = New Bitmap(BarImage, ObjectProperties.Width, ObjectProperties.Height)
+                    BarImage.Dispose()
                 ElseIf ObjectStruct.ObjectType = eObjectType.ObjectTypeSwitch Then
                     If ObjectProperties.InitialValue = 0 Then
                         Image = New Bitmap(GetImage(Images, ObjectProperties.Image1ID), ObjectProperties.Width, ObjectProperties.Height)
@@ -268,6 +272,9 @@ Partial Public Class frmTouchscreen
                 End If
 
                 g.DrawImage(Image, AlignImage(ObjectProperties.X, ObjectProperties.Y, Image.Width, Image.Height, alignment))
+                g.Dispose()
+                If Image IsNot Placeholder Then Placeholder.Dispose()
+                Image.Dispose()
             Next
         End If
 
@@ -276,18 +283,20 @@ Partial Public Class frmTouchscreen
 
             ' Marks start at one grid step from the origin. The step must be at least 1, because a
             ' Step of 0 never advances the loop.
+            Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(Page)
             For x As Integer = s To ScreenWidth - 1 Step s
                 For y As Integer = s To ScreenHeight - 1 Step s
                     Dim TempPixel As Color = Page.GetPixel(x, y)
                     ' Each cross is drawn in the inverse colour of the pixel beneath it, so it
                     ' stays visible on any background.
                     Dim p As New Pen(Color.FromArgb(255 - TempPixel.R, 255 - TempPixel.G, 255 - TempPixel.B))
-                    Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(Page)
 
                     g.DrawLine(p, x - 1, y, x + 1, y)
                     g.DrawLine(p, x, y - 1, x, y + 1)
+                    p.Dispose()
                 Next
             Next
+            g.Dispose()
         End If
 
         If SelectedObjects.Count > 0 Then
@@ -350,7 +359,10 @@ Partial Public Class frmTouchscreen
                 Dim W As Integer = ObjectProperties.Width
                 Dim H As Integer = ObjectProperties.Height
 
-                Dim AlignedXY As Point = AlignImage(X, Y, W, H, ObjectProperties.Alignment)
+                ' Drawn centred unless it is text, as DrawPage draws it.
+                Dim Alignment As Byte = 1
+                If ObjectStruct.ObjectType = eObjectType.ObjectTypeText Then Alignment = ObjectProperties.Alignment
+                Dim AlignedXY As Point = AlignImage(X, Y, W, H, Alignment)
                 Y = AlignedXY.Y
                 X = AlignedXY.X
 
@@ -450,14 +462,16 @@ Partial Public Class frmTouchscreen
 
                 Dim W As Integer = ObjectProperties.Width
                 Dim H As Integer = ObjectProperties.Height
+                Dim Alignment As Byte = 1
                 ' Text objects take their size from the rendered bitmap stored on the object, not
-                ' from the properties.
+                ' from the properties, and only text is drawn by its own alignment.
                 If ObjectStruct.ObjectType = eObjectType.ObjectTypeText Then
                     W = ObjectStruct.Width
                     H = ObjectStruct.Height
+                    Alignment = ObjectProperties.Alignment
                 End If
 
-                Dim aXY As Point = AlignImage(AlignedX, AlignedY, W, H, ObjectProperties.Alignment)
+                Dim aXY As Point = AlignImage(AlignedX, AlignedY, W, H, Alignment)
                 AlignedX = aXY.X
                 AlignedY = aXY.Y
 
@@ -747,9 +761,10 @@ Partial Public Class frmTouchscreen
             ' Each move starts from the saved page, so earlier previews do not pile up. Only the
             ' preview and the X/Y boxes change here; the stored object position is not touched in
             ' this handler.
-            Picture1.Image = PageBackup.Clone
+            Call ShowMovePreview(PageBackup.Clone)
             Dim g As Graphics = Graphics.FromImage(Picture1.Image)
             g.DrawImage(MoveImage, ScreenLocation.X, ScreenLocation.Y)
+            g.Dispose()
         ElseIf SelectionAreaActive Then
             SelectionAreaEndX = e.X / ScreenScaler
             SelectionAreaEndY = e.Y / ScreenScaler
@@ -762,8 +777,11 @@ Partial Public Class frmTouchscreen
             p.DashPattern = dash
 
             g.DrawRectangle(p, SelectionAreaStartX, SelectionAreaStartY, SelectionAreaEndX - SelectionAreaStartX, SelectionAreaEndY - SelectionAreaStartY)
+            g.Dispose()
+            p.Dispose()
 
-            Picture1.Image = b.Clone
+            Call ShowMovePreview(b.Clone)
+            b.Dispose()
         End If
     End Sub
 
@@ -794,6 +812,15 @@ Partial Public Class frmTouchscreen
         Call DrawPage()
         Call SetSelectedObjectProperties()
         Call SetPageTreeview()
+    End Sub
+
+    Private MovePreviewImage As Image
+
+    Private Sub ShowMovePreview(ByVal NewImage As Image)
+        Dim OldPreview As Image = MovePreviewImage
+        MovePreviewImage = NewImage
+        Picture1.Image = NewImage
+        If Not IsNothing(OldPreview) Then OldPreview.Dispose()
     End Sub
 
     Private Sub Picture1_MouseLeave(sender As Object, e As System.EventArgs) Handles Picture1.MouseLeave
