@@ -100,8 +100,8 @@ Partial Public Class frmTouchscreen
             If ObjectProperties.Width + dw > 0 Then ObjectProperties.Width += dw
             If ObjectProperties.Height + dh > 0 Then ObjectProperties.Height += dh
 
-            If ObjectProperties.X + ObjectProperties.Width / 2 >= ScreenWidth Then Exit Sub
-            If ObjectProperties.Y + ObjectProperties.Height / 2 >= ScreenHeight Then Exit Sub
+            If ObjectProperties.X + ObjectProperties.Width / 2 >= ScreenWidth Then Continue For
+            If ObjectProperties.Y + ObjectProperties.Height / 2 >= ScreenHeight Then Continue For
 
             SelectedObjects.Item(i) = ObjectProperties
             ResizeObject(CurrentPage.Objects, CUShort(SelectedObjects.Item(i).ObjectID), dw, dh)
@@ -676,6 +676,7 @@ Partial Public Class frmTouchscreen
         End If
 
         'Remove selected page from list
+        If tvwPages.SelectedNode.Level = 1 Then Exit Sub
         DeletePageFromPageList(Pages, CInt(Mid(tvwPages.SelectedNode.Name, 4)))
 
         'Remove page from treeview
