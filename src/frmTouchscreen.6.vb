@@ -29,9 +29,11 @@ Partial Public Class frmTouchscreen
                             Dim p As New PictureBox
                             p.Height = ThumbHeight
                             p.Width = ThumbWidth
-                            Dim fs As New IO.FileStream(FileItem, IO.FileMode.Open, IO.FileAccess.Read)
-                            p.Image = Image.FromStream(fs)
-                            fs.Close()
+                            Using fs As New IO.FileStream(FileItem, IO.FileMode.Open, IO.FileAccess.Read)
+                                Using img As Image = Image.FromStream(fs)
+                                    p.Image = New Bitmap(img)
+                                End Using
+                            End Using
                             p.SizeMode = PictureBoxSizeMode.StretchImage
                             p.BorderStyle = BorderStyle.FixedSingle
                             ' The full file path is kept in Name so MouseDownHandler can reload
@@ -171,7 +173,14 @@ Partial Public Class frmTouchscreen
     ''' Each subfolder of the chosen group holds one button.
     ''' </summary>
     Public Sub SelectButtonGroup(ButtonFolder As String)
+        Dim OldControls(flpButtons.Controls.Count - 1) As Control
+        flpButtons.Controls.CopyTo(OldControls, 0)
         flpButtons.Controls.Clear()
+        For Each c As Control In OldControls
+            Dim pb As PictureBox = TryCast(c, PictureBox)
+            If pb IsNot Nothing AndAlso pb.Image IsNot Nothing Then pb.Image.Dispose()
+            c.Dispose()
+        Next
         ButtonFolder = My.Settings.GraphicsFilePath & "\Buttons\" & ButtonFolder & "\"
         Dim Option1 As String
         Dim ThumbHeight As Integer = 50
@@ -507,6 +516,7 @@ Partial Public Class frmTouchscreen
                     w = w
                 End If
                 DragImage = New Bitmap(b, w, h)
+                b.Dispose()
             End If
             ' With no argument, MakeTransparent takes the colour of the bottom-left pixel as the
             ' transparent colour. Mono matches that colour without its alpha, so a corner that is
