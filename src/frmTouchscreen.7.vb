@@ -102,7 +102,7 @@ Partial Public Class frmTouchscreen
 
 		' The preview is redrawn on a clone of the clean page each time, so earlier frames do not
 		' pile up and PageBackup stays unmarked.
-		Picture1.Image = PageBackup.Clone
+		Call ShowMovePreview(PageBackup.Clone)
 		' Cleared on every move so the drop only adds a down image while the cursor is over a
 		' button right now.
 		DragOverObjectID = 0
@@ -115,7 +115,7 @@ Partial Public Class frmTouchscreen
 		lblMouseScreenPositionY.Text = scrSize.Y
 
 		'See if we're drawing over a button object where this object will be overlaid onto a button as a down image. If so, draw a boundary around it
-		If Mid(DragObj.Name, 1, 2) = "XX" Then
+		If Mid(DragObj.Name, 1, 2) = "BT" Then
 			If CurrentPage.Objects.Count > 0 Then
 				' Searching from the end of the list finds the last-added button first when
 				' buttons overlap.
@@ -132,12 +132,15 @@ Partial Public Class frmTouchscreen
 							objRect = New Rectangle(objProps.X - objProps.Width / 2, objProps.Y - objProps.Height / 2, objProps.Width, objProps.Height)
 							g.DrawRectangle(objPen, objRect)
 							DragOverObjectID = SelectedDisplayObject.ObjectID
+							objPen.Dispose()
+							g.Dispose()
 							Exit Sub
 						End If
 					End If
 				Next
 			End If
 		End If
+		g.Dispose()
 
 		' This is filled only while the name box is empty, so later DragOver events in the same
 		' drag leave it alone.
@@ -237,7 +240,13 @@ Partial Public Class frmTouchscreen
 		' While bLoading is set, nothing is redrawn and any previous preview stays in the panel.
 		If bLoading Then Exit Sub
 
+		Dim oldControls(pnlAddTextImage.Controls.Count - 1) As Control
+		pnlAddTextImage.Controls.CopyTo(oldControls, 0)
 		pnlAddTextImage.Controls.Clear()
+		For Each oldControl As Control In oldControls
+			If TypeOf oldControl Is PictureBox AndAlso CType(oldControl, PictureBox).Image IsNot Nothing Then CType(oldControl, PictureBox).Image.Dispose()
+			oldControl.Dispose()
+		Next
 
 		' The panel is cleared first, so empty text leaves no preview behind.
 		If txtAddText.Text = "" Then Exit Sub
@@ -275,9 +284,9 @@ Partial Public Class frmTouchscreen
 		boundries = gpath.GetBounds()
 		' The path is drawn at its own coordinates, not shifted by the bounds' X and Y, so the
 		' extra room keeps glyphs that start right of or below the origin inside the bitmap.
-		' Bounds of 100x20 give a 110x28 bitmap. Empty bounds would make a zero-size Bitmap, which
-		' throws.
-		b = New Bitmap(CInt(boundries.Width * 1.1), CInt(boundries.Height * 1.4))
+		' Bounds of 100x20 give a 110x28 bitmap. Empty bounds give a bitmap of at least one pixel
+		' each way.
+		b = New Bitmap(Math.Max(1, CInt(boundries.Width * 1.1)), Math.Max(1, CInt(boundries.Height * 1.4)))
 
 		g = Graphics.FromImage(b)
 		g.SmoothingMode = Drawing.Drawing2D.SmoothingMode.AntiAlias
@@ -286,7 +295,12 @@ Partial Public Class frmTouchscreen
 		p = New Pen(BorderColour, 0)
 
 		g.DrawPath(p, gpath)
-		g.FillPath(New SolidBrush(FillColour), gpath)
+		Using br As New SolidBrush(FillColour)
+			g.FillPath(br, gpath)
+		End Using
+		p.Dispose()
+		g.Dispose()
+		gpath.Dispose()
 		Return b
 	End Function
 
