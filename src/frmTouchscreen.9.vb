@@ -151,6 +151,8 @@ Partial Public Class frmTouchscreen
         If ObjectSubTypeByte > 63 Then
             rbTempDegF.Checked = True
             ObjectSubTypeByte = ObjectSubTypeByte - 64
+        Else
+            rbTempDegC.Checked = True
         End If
         If ObjectSubTypeByte = 1 Then
             rbTempTypePT100.Checked = True
