@@ -615,6 +615,9 @@ Module mdTSObjects
                 Pg.BackgroundID = DataEntry.Word2
                 If (newEntry = True) Then
                     AddNewPageToPageList(Pages, "", pageID)
+                    Pg = GetPage(Pages, pageID)
+                    Pg.BackgroundID = DataEntry.Word2
+                    EditPage(Pages, pageID, Pg)
                 Else
                     EditPage(Pages, pageID, Pg)
                 End If
