@@ -273,7 +273,7 @@ Module mdTSPageHandlers
 
     Public Function MoveObjectTo(ByRef ObjList As List(Of TSObjectStruct), ObjID As UInt16, X As UInt16, Y As UInt16) As Boolean
         Dim Obj As TSObjectStruct = GetObject(ObjList, ObjID)
-        If IsNothing(Obj) Then Return False
+        If IsNothing(Obj) OrElse IsNothing(Obj.ObjectData) Then Return False
 
         SetU16ValueIntoObjectData(Obj, 0, X)
         SetU16ValueIntoObjectData(Obj, 2, Y)
@@ -283,7 +283,7 @@ Module mdTSPageHandlers
 
     Public Function ResizeObject(ByRef ObjList As List(Of TSObjectStruct), ObjID As UInt16, dW As Integer, dH As Integer) As Boolean
         Dim Obj As TSObjectStruct = GetObject(ObjList, ObjID)
-        If IsNothing(Obj) Then Return False
+        If IsNothing(Obj) OrElse IsNothing(Obj.ObjectData) Then Return False
 
         If Obj.ObjectType = 5 Then Return False 'Button images can't be resized
 
@@ -300,7 +300,9 @@ Module mdTSPageHandlers
 
     Public Function ResizeObjectTo(ByRef ObjList As List(Of TSObjectStruct), ObjID As UInt16, W As UInt16, H As UInt16) As Boolean
         Dim Obj As TSObjectStruct = GetObject(ObjList, ObjID)
-        If IsNothing(Obj) Then Return False
+        If IsNothing(Obj) OrElse IsNothing(Obj.ObjectData) Then Return False
+
+        If Obj.ObjectType = 5 Then Return False 'Button images can't be resized
 
         SetU16ValueIntoObjectData(Obj, 4, W)
         SetU16ValueIntoObjectData(Obj, 6, H)
