@@ -61,15 +61,15 @@ Module mdTSScriptData
 
     ''' <summary>
     ''' Returns an empty list when there is no data, and Nothing when a header or payload runs past
-    ''' the end. An empty array also returns Nothing, because the loop always checks for one header.
+    ''' the end. An empty array also returns an empty list.
     ''' </summary>
     Public Function GetEventScriptData(EventScript As clsTSDataFileEntry) As List(Of TSScriptData)
         Dim Data As New List(Of TSScriptData)
-        If IsNothing(EventScript.Data) Then
+        If IsNothing(EventScript.Data) OrElse EventScript.Data.Length = 0 Then
             Return Data
         Else
             Dim Bytes() As Byte = EventScript.Data
-            Dim n As UInt16 = 0
+            Dim n As Integer = 0
             Do
                 If CUInt(Bytes.Count) - CUInt(n) < 4 Then
                     'See if there is enough data for a header
