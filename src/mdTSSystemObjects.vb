@@ -41,10 +41,9 @@ Module mdTSSystemObjects
         Dim ctr As Integer
 
         'First 4 bytes are the IP
-        ReturnList.Add(0)
-        ReturnList.Add(0)
-        ReturnList.Add(0)
-        ReturnList.Add(0)
+        For ctr = 1 To 4
+            If ctr <= Len(ObjData.IP) Then ReturnList.Add(Asc(Mid(ObjData.IP, ctr, 1))) Else ReturnList.Add(0)
+        Next
 
         'Add data divider
         ReturnList.Add(Asc("|"))
@@ -485,7 +484,7 @@ Module mdTSSystemObjects
                 ElseIf Obj.ObjectSubType = 3 Then
 
                     '3 = Single
-                    TimeDate = New DateTime(2015, Obj.ObjectData.Item(0), Obj.ObjectData.Item(1), Obj.ObjectData.Item(2), Obj.ObjectData.Item(3), 0)
+                    TimeDate = New DateTime(2016, Obj.ObjectData.Item(0), Obj.ObjectData.Item(1), Obj.ObjectData.Item(2), Obj.ObjectData.Item(3), 0)
                     RetStruct.SingleDay = TimeDate
 
                 End If
