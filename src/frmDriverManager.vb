@@ -811,7 +811,7 @@ NextDriver:
             'Delete file and remove from list
             Try
                 If Not FN = "" Then
-                    My.Computer.FileSystem.DeleteFile(FN, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                    My.Computer.FileSystem.DeleteFile(FN)
                 Else
                     If bErrorNote = False Then
                         MsgBox("You need to close and re-open the driver manager before you can delete this file.")
