@@ -29,7 +29,8 @@ Module Helpers
 
     ''' <summary>
     ''' Runs Work and answers the dialogs it opens, in turn, as a user would: each answer is the
-    ''' button to press, or "name|button" to type the name into the dialog's name box first.
+    ''' button to press, or "name|button" to type the name into the dialog's name box (or its only
+    ''' text box) first.
     ''' </summary>
     Sub AnswerDialogs(Work As Action, ParamArray Answers() As String)
         Dim Unanswered As New Queue(Of String)(Answers)
@@ -42,7 +43,11 @@ Module Helpers
                                         If Button IsNot Nothing Then
                                             Unanswered.Dequeue()
                                             If Unanswered.Count = 0 Then Answer.Stop()
-                                            If Parts.Length = 2 Then Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Parts(0)
+                                            If Parts.Length = 2 Then
+                                                Dim NameBox As Control = Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                                If NameBox Is Nothing Then NameBox = Controls.OfType(Of TextBox).First()
+                                                NameBox.Text = Parts(0)
+                                            End If
                                             Button.PerformClick()
                                             Exit For
                                         End If

@@ -59,6 +59,42 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub ModelSharedByTwoManufacturersOpensTheChosenOnesDriver()
+        Dim Root As String = MakeLibrary()
+        Directory.CreateDirectory(Path.Combine(Root, "Beta", "RS232"))
+        File.WriteAllLines(Path.Combine(Root, "Beta", "RS232", "Amp.dsl"), {"MANUFACTURER=Beta", "TYPE=SERIAL", "VERSION=1", "CODESET=1",
+            "PROTOCOL=9600,n,8,1", "DEVICETYPE=Amplifier", "MODELS=A2", "Power/On=0B01", "ENDCODESET"})
+        LibraryLoadData()
+        Dim Chosen As String = LibDataSerial(0).Manufacturer
+
+        Dim Window As New frmLibrary
+        Window.Show()
+        Window.cboProtocol.Text = "Serial"
+        Window.cboManufacturer.SelectedItem = Chosen
+        Window.lstModels.SelectedItem = "A2"
+        Dim Shown As String = Window.txtManufacturer.Text
+        Window.Close()
+        Assert.Equal(Chosen, Shown)
+    End Sub
+
+    <Fact>
+    Public Sub NewDriverKeepsTheWholeManufacturerNameInItsFileName()
+        Dim Root As String = MakeLibrary()
+        LibraryLoadData()
+
+        Dim Window As New frmLibrary
+        Window.Show()
+        Window.cboProtocol.Text = "Serial"
+        AnswerDialogs(Sub() Window.btnNew.PerformClick(), "Acme Pro|OK")
+        Window.txtDeviceType.Text = "Amplifier"
+        Window.lstModelList.Items.Add("P1")
+        Window.tvwCommandList.Nodes.Add("0A01", "Power")
+        Window.SaveLibraryFile()
+        Window.Close()
+        Assert.True(File.Exists(Path.Combine(Root, "Acme Pro", "RS232", "Acme Pro_1.dsl")))
+    End Sub
+
+    <Fact>
     Public Sub ImportedDriverLandsInItsManufacturerAndTypeFolder()
         Dim Root As String = MakeLibrary()
         LibraryLoadData()
@@ -94,7 +130,14 @@ Public Class LibraryTests
         Assert.Equal(2, Manager.lstNewDrivers.Items.Count)
         Assert.Equal(1, Manager.lstUpdates.Items.Count)
         Manager.btnAll.PerformClick()
+        ' Removing two selected drivers deletes the file of each.
+        For Each Item As Windows.Forms.ListViewItem In Manager.lstInstalledDrivers.Items
+            Item.Selected = Item.Text = "Tv.dsl" OrElse Item.Text = "Proj.dsl"
+        Next
+        AnswerDialogs(Sub() Manager.btnRemove.PerformClick(), "Yes")
         Manager.Close()
+        Assert.False(File.Exists(Path.Combine(Root, "Acme", "IR", "Tv.dsl")))
+        Assert.False(File.Exists(Path.Combine(Root, "Beta", "Ethernet", "Proj.dsl")))
         Assert.Equal({"3", "1", "1"}, LibDataSerial.Select(Function(d) d.Version).OrderByDescending(Function(v) v))
         Assert.True(File.Exists(Path.Combine(Root, "Delta", "RS232", "Dac.dsl")))
     End Sub
