@@ -33,17 +33,17 @@ Public Class frmMain
             Next
             Exit Sub
         End If
-        Dim FileMenu As New frmLibrary
-        FileMenu.MdiParent = Me
+        Dim ChildWindow As New frmLibrary
+        ChildWindow.MdiParent = Me
         ' A stored top of 0 is treated as "never saved" and the window is centred. A window saved
         ' at top 0 is also centred.
         If My.Settings.LibraryTop <> 0 Then
-            FileMenu.Top = My.Settings.LibraryTop
-            FileMenu.Left = My.Settings.LibraryLeft
+            ChildWindow.Top = My.Settings.LibraryTop
+            ChildWindow.Left = My.Settings.LibraryLeft
         Else
-            FileMenu.StartPosition = FormStartPosition.CenterScreen
+            ChildWindow.StartPosition = FormStartPosition.CenterScreen
         End If
-        FileMenu.Show()
+        ChildWindow.Show()
         LibraryOpen = True
     End Sub
 
@@ -586,52 +586,52 @@ Public Class frmMain
     ''' Creates the keypad window for Model. An empty filename means a new, untitled project.
     ''' </summary>
     Public Sub OpenKP(ByVal Model As String, ByVal Title As String, ByVal filename As String)
-        Dim FileMenu As New frmKeypad
-        FileMenu.MdiParent = Me
-        FileMenu.kpModel = Model
-        FileMenu.StartPosition = FormStartPosition.CenterScreen
-        FileMenu.MinimizeBox = False
-        FileMenu.MaximizeBox = False
-        FileMenu.Text = Title
-        FileMenu.Show()
+        Dim ChildWindow As New frmKeypad
+        ChildWindow.MdiParent = Me
+        ChildWindow.kpModel = Model
+        ChildWindow.StartPosition = FormStartPosition.CenterScreen
+        ChildWindow.MinimizeBox = False
+        ChildWindow.MaximizeBox = False
+        ChildWindow.Text = Title
+        ChildWindow.Show()
 
         ' Pending messages are processed, so the window is shown and painted before LoadData
         ' starts.
         Application.DoEvents()
 
         If filename <> "" Then
-            FileMenu.LoadData(filename)
+            ChildWindow.LoadData(filename)
         End If
 
     End Sub
 
     Public Sub OpenRSM4(ByVal title As String, ByVal filename As String)
-        Dim FileMenu As New frmRSM4
-        FileMenu.MdiParent = Me
-        FileMenu.StartPosition = FormStartPosition.CenterScreen
-        FileMenu.MinimizeBox = False
-        FileMenu.MaximizeBox = False
-        FileMenu.Text = title
-        FileMenu.Show()
+        Dim ChildWindow As New frmRSM4
+        ChildWindow.MdiParent = Me
+        ChildWindow.StartPosition = FormStartPosition.CenterScreen
+        ChildWindow.MinimizeBox = False
+        ChildWindow.MaximizeBox = False
+        ChildWindow.Text = title
+        ChildWindow.Show()
         If filename <> "" Then
-            FileMenu.LoadData(filename)
+            ChildWindow.LoadData(filename)
         End If
     End Sub
 
     Public Sub OpenTS(ByVal title As String, ByVal filename As String, ByVal ModelID As Integer)
-        Dim FileMenu As New frmTouchscreen
-        FileMenu.MdiParent = Me
-        FileMenu.StartPosition = FormStartPosition.CenterScreen
-        FileMenu.MinimizeBox = True
-        FileMenu.MaximizeBox = True
-        FileMenu.Text = title
+        Dim ChildWindow As New frmTouchscreen
+        ChildWindow.MdiParent = Me
+        ChildWindow.StartPosition = FormStartPosition.CenterScreen
+        ChildWindow.MinimizeBox = True
+        ChildWindow.MaximizeBox = True
+        ChildWindow.Text = title
 
         ' The touchscreen receives the file path before Show instead of a LoadData call
         ' afterwards.
-        FileMenu.TSModel = GetProductText(ModelID)
+        ChildWindow.TSModel = GetProductText(ModelID)
 
-        FileMenu.TSFilePath = filename
-        FileMenu.Show()
+        ChildWindow.TSFilePath = filename
+        ChildWindow.Show()
     End Sub
 
     ''' <summary>
