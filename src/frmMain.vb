@@ -26,7 +26,7 @@ Public Class frmMain
     ''' A second library window is not created while LibraryOpen is set. Once the flag is set, only
     ''' clearing it lets a new window be made.
     ''' </summary>
-    Private Sub OpenToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenDriverToolStripMenuItem1.Click
+    Private Sub OpenDriverToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenDriverToolStripMenuItem1.Click
         If LibraryOpen Then
             For Each childForm As Form In MdiChildren
                 If TypeOf childForm Is frmLibrary Then childForm.BringToFront()

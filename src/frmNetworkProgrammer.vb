@@ -243,7 +243,7 @@ Public Class frmNetworkProgrammer
         Next
     End Sub
 
-    Private Sub ListView1_ColumnWidthChanging(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnWidthChangingEventArgs) Handles lstProgramList.ColumnWidthChanging
+    Private Sub lstProgramList_ColumnWidthChanging(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnWidthChangingEventArgs) Handles lstProgramList.ColumnWidthChanging
         e.Cancel = True
         ' Column widths are fixed by cancelling every resize.
         e.NewWidth = lstProgramList.Columns(e.ColumnIndex).Width

@@ -1175,7 +1175,7 @@ TransferComplete:
         End If
     End Sub
 
-    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles btnSetColour.Click
+    Private Sub btnSetColour_Click(sender As Object, e As EventArgs) Handles btnSetColour.Click
         Dim i As Integer
         Dim x As Integer
 

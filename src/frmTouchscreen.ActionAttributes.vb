@@ -344,7 +344,7 @@ End Sub
 ''' ClearAttributesBox hides the min and max labels, so they are shown again here when the group
 ''' reappears in number mode.
 ''' </summary>
-Private Sub grpAttributeValue_VisibleChanged(sender As Object, e As EventArgs) Handles grpObjectValue.VisibleChanged
+Private Sub grpObjectValue_VisibleChanged(sender As Object, e As EventArgs) Handles grpObjectValue.VisibleChanged
     If rbnObjectValueByNumber.Checked = True Then
         lblAttributeValueMin.Visible = True
         lblAttributeValueMax.Visible = True

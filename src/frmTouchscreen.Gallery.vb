@@ -152,7 +152,7 @@ Partial Public Class frmTouchscreen
         If lstButtonGroup.SelectedIndex = -1 Then Exit Sub
         SelectButtonGroup(lstButtonGroup.SelectedItem)
     End Sub
-    Private Sub lstBarsGroup_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles lstBarGroup.SelectedIndexChanged
+    Private Sub lstBarGroup_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles lstBarGroup.SelectedIndexChanged
         If lstBarGroup.SelectedIndex = -1 Then Exit Sub
         SelectBarGroup(lstBarGroup.SelectedItem)
     End Sub

@@ -588,7 +588,7 @@ SameName:
 
     End Sub
 
-    Private Sub chkTimerObjectRepeat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkTimerObjectRunning.Click
+    Private Sub chkTimerObjectRunning_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkTimerObjectRunning.Click
 
         SetTimerObjectProperties()
 
