@@ -83,47 +83,47 @@ Public Class clsNetworkFunctions
         ' worker fails and the Complete handler still clears IsRunning.
         MyUdpClient = New UdpClient(55555)
         Try
-        MyUdpClient.EnableBroadcast = True
+            MyUdpClient.EnableBroadcast = True
 
-        Dim sendbytes As [Byte]() = Encoding.ASCII.GetBytes("DSD?")
-        Dim RemoteIpEndPoint As New IPEndPoint(IPAddress.Parse("255.255.255.255"), 55555)
-        MyUdpClient.Send(sendbytes, sendbytes.Length, RemoteIpEndPoint)
+            Dim sendbytes As [Byte]() = Encoding.ASCII.GetBytes("DSD?")
+            Dim RemoteIpEndPoint As New IPEndPoint(IPAddress.Parse("255.255.255.255"), 55555)
+            MyUdpClient.Send(sendbytes, sendbytes.Length, RemoteIpEndPoint)
 
-        Dim sw As New Stopwatch
-        sw.Start()
-        Dim ep As New IPEndPoint(IPAddress.Any, 55555)
-        ' Polls without blocking for the whole window, so replies arriving after 5000 ms are not
-        ' read.
-        While (sw.ElapsedMilliseconds < DEVICE_SEARCH_TIMEOUT_MS)
-            If MyUdpClient.Available > 0 Then
-                Dim receivedbytes As [Byte]() = MyUdpClient.Receive(ep)
-                Dim receivedData As String = Encoding.ASCII.GetString(receivedbytes)
+            Dim sw As New Stopwatch
+            sw.Start()
+            Dim ep As New IPEndPoint(IPAddress.Any, 55555)
+            ' Polls without blocking for the whole window, so replies arriving after 5000 ms are not
+            ' read.
+            While (sw.ElapsedMilliseconds < DEVICE_SEARCH_TIMEOUT_MS)
+                If MyUdpClient.Available > 0 Then
+                    Dim receivedbytes As [Byte]() = MyUdpClient.Receive(ep)
+                    Dim receivedData As String = Encoding.ASCII.GetString(receivedbytes)
 
-                ' Mid is 1-based. The broadcast query "DSD?" can come back to this same port, and
-                ' this prefix check skips it.
-                If (Mid(receivedData, 1, 4) = "DSD=") Then
-                    receivedData = Mid(receivedData, 5)
-                    Dim RxWords = receivedData.Split("|"c)
-                    ' Replies with fewer than three fields are dropped. Extra fields are ignored.
-                    If RxWords.Length < 3 Then Continue While
-                    Dim Device As New strNetworkDevice
-                    Device.Product = RxWords(0)
-                    Device.FW = RxWords(1)
-                    Device.Name = RxWords(2)
-                    ' The address comes from the sender's endpoint, which Receive overwrites, not
-                    ' from the payload.
-                    Device.IP = ep.Address.ToString
-                    Device.MAC = GetMacAddress(Device.IP)
-                    ' Replies are not de-duplicated, so a device that answers twice is listed
-                    ' twice.
-                    NetworkDiscovery.Devices.Add(Device)
-                    NetworkDiscovery.Updated = True
+                    ' Mid is 1-based. The broadcast query "DSD?" can come back to this same port, and
+                    ' this prefix check skips it.
+                    If (Mid(receivedData, 1, 4) = "DSD=") Then
+                        receivedData = Mid(receivedData, 5)
+                        Dim RxWords = receivedData.Split("|"c)
+                        ' Replies with fewer than three fields are dropped. Extra fields are ignored.
+                        If RxWords.Length < 3 Then Continue While
+                        Dim Device As New strNetworkDevice
+                        Device.Product = RxWords(0)
+                        Device.FW = RxWords(1)
+                        Device.Name = RxWords(2)
+                        ' The address comes from the sender's endpoint, which Receive overwrites, not
+                        ' from the payload.
+                        Device.IP = ep.Address.ToString
+                        Device.MAC = GetMacAddress(Device.IP)
+                        ' Replies are not de-duplicated, so a device that answers twice is listed
+                        ' twice.
+                        NetworkDiscovery.Devices.Add(Device)
+                        NetworkDiscovery.Updated = True
+                    End If
                 End If
-            End If
-        End While
+            End While
         Finally
-        MyUdpClient.Close()
-        MyUdpClient = Nothing
+            MyUdpClient.Close()
+            MyUdpClient = Nothing
         End Try
     End Sub
 

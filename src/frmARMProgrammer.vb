@@ -38,175 +38,175 @@ Public Class frmARMProgrammer
 
         Dim fSource As IO.FileStream = Nothing
         Try
-        If IO.File.Exists(Filename) = False Then GoTo CloseAndExit
-        fSource = IO.File.Open(Filename, IO.FileMode.Open)
+            If IO.File.Exists(Filename) = False Then GoTo CloseAndExit
+            fSource = IO.File.Open(Filename, IO.FileMode.Open)
 
-        Dim FWFileAtts As strFWFileAtts
-        FWFileAtts = GetFileAttributes(fSource)
+            Dim FWFileAtts As strFWFileAtts
+            FWFileAtts = GetFileAttributes(fSource)
 
-        If FWFileAtts.Equals(New strFWFileAtts) Then
-            MsgBox("Error in file.")
-            GoTo CloseAndExit
-        End If
-
-
-        Dim IsBootLoad As Boolean = False
-        If FWFileAtts.Product = "TS Series" Then
-            If Product = "TS43" Or Product = "TS35V" Then IsBootLoad = True
-        End If
-
-        Dim DeviceProcessor As String = ""
-
-        If SendCommandStringWithReply("PROC?", DeviceProcessor) = False Then
-            MsgBox("Unable to program this device.")
-            GoTo CloseAndExit
-        End If
-
-        Dim MemModel As strMemoryData
-        MemModel = New strMemoryData
-
-        'GET THE MEMORY ATTRIBUTES FOR THIS PROCESSOR
-        If GetMemoryModel(Mid(DeviceProcessor, 6), FWFileAtts.CodeType, MemModel) = False Then
-            MsgBox("Unable to program this device.")
-            GoTo CloseAndExit
-        End If
-
-        'ERASE THE FLASH
-        lblMsg.Text = "Erasing..."
-        lblPercent.Text = "0%"
-        lblPercent.Visible = True
-        pbProgress.Value = 0
-
-        Dim NumSectors As UInt16
-        Dim CurrentAddress As UInt32
-        Dim SectorSize As UInt32
-        ' CodeType 0 selects the firmware region and 1 the boot region. Any other value leaves
-        ' NumSectors at 0, so the erase loop does not run.
-        If FWFileAtts.CodeType = 0 Then
-            NumSectors = MemModel.FWSectorCount
-            CurrentAddress = MemModel.FWUpdateBaseAddress
-            SectorSize = MemModel.FWSectorSize
-        ElseIf FWFileAtts.CodeType = 1 Then
-            NumSectors = MemModel.BootSectorCount
-            CurrentAddress = MemModel.BootUpdateBaseAddress
-            SectorSize = MemModel.BootSectorSize
-        End If
-
-        ' For example, STM32F429IIT firmware erases 7 sectors of 0x10000 from 0x8120000, ending
-        ' before 0x8190000.
-        pbProgress.Maximum = NumSectors
-        For X = 1 To NumSectors
-            pbProgress.Value = X
-            lblPercent.Text = CStr(Math.Round(pbProgress.Value / pbProgress.Maximum * 100, 0)) & "%"
-            ' Lets the dialog repaint, since this loop blocks the UI thread.
-            Application.DoEvents()
-            If EraseSectorAtAddress(CurrentAddress) = False Then
-                MsgBox("Error Erasing Device Memory.")
+            If FWFileAtts.Equals(New strFWFileAtts) Then
+                MsgBox("Error in file.")
                 GoTo CloseAndExit
             End If
-            CurrentAddress += SectorSize
 
-        Next
 
-        'WRITE THE FIRMWARE TO FLASH
-        lblMsg.Text = "Transferring Data..."
-        lblPercent.Text = "0%"
-        pbProgress.Value = 0
-        ' The bar is scaled to the header's total byte count and advanced by each chunk sent.
-        pbProgress.Maximum = FWFileAtts.TotalBytes
-        Application.DoEvents()
-
-        Dim FwData As Byte()
-        Dim ReadOffset As UInt32 = 0
-        Do
-            FwData = ReadDataSegment(fSource, ReadOffset)
-
-            If FWFileAtts.CodeType = 0 Then
-                ' Shift the segment's file address into the update region. For STM32F429IIT
-                ' firmware, 0x8120000 - 0x8020000 = 0x100000, so a segment at 0x8020000 is written
-                ' at 0x8120000.
-                ReadOffset += (MemModel.FWUpdateBaseAddress - MemModel.FWBaseAddress)
-            ElseIf FWFileAtts.CodeType = 1 Then
-                ReadOffset += (MemModel.BootUpdateBaseAddress - MemModel.BootBaseAddress)
+            Dim IsBootLoad As Boolean = False
+            If FWFileAtts.Product = "TS Series" Then
+                If Product = "TS43" Or Product = "TS35V" Then IsBootLoad = True
             End If
 
-            If IsNothing(FwData) = True Then Exit Do
+            Dim DeviceProcessor As String = ""
 
-            Dim BytesRemaining As UInt32 = FwData.Length
-            Dim LocalOffset As UInt32 = 0
-            ' Data is sent in 32-byte chunks, and the last chunk carries the remainder. For
-            ' example, 70 bytes go out as 32, 32 and 6.
-            Dim BytesToTransfer As Byte = 32
+            If SendCommandStringWithReply("PROC?", DeviceProcessor) = False Then
+                MsgBox("Unable to program this device.")
+                GoTo CloseAndExit
+            End If
 
-            While BytesRemaining > 0
-                If BytesRemaining < 32 Then
-                    BytesToTransfer = BytesRemaining
-                End If
+            Dim MemModel As strMemoryData
+            MemModel = New strMemoryData
 
-                Dim Chunk(BytesToTransfer - 1) As Byte
-                Array.Copy(FwData, LocalOffset, Chunk, 0, BytesToTransfer)
-                If WriteBytes(ReadOffset, BytesToTransfer, Chunk, 0) = False Then
-                    MsgBox("Error transferring data.")
+            'GET THE MEMORY ATTRIBUTES FOR THIS PROCESSOR
+            If GetMemoryModel(Mid(DeviceProcessor, 6), FWFileAtts.CodeType, MemModel) = False Then
+                MsgBox("Unable to program this device.")
+                GoTo CloseAndExit
+            End If
+
+            'ERASE THE FLASH
+            lblMsg.Text = "Erasing..."
+            lblPercent.Text = "0%"
+            lblPercent.Visible = True
+            pbProgress.Value = 0
+
+            Dim NumSectors As UInt16
+            Dim CurrentAddress As UInt32
+            Dim SectorSize As UInt32
+            ' CodeType 0 selects the firmware region and 1 the boot region. Any other value leaves
+            ' NumSectors at 0, so the erase loop does not run.
+            If FWFileAtts.CodeType = 0 Then
+                NumSectors = MemModel.FWSectorCount
+                CurrentAddress = MemModel.FWUpdateBaseAddress
+                SectorSize = MemModel.FWSectorSize
+            ElseIf FWFileAtts.CodeType = 1 Then
+                NumSectors = MemModel.BootSectorCount
+                CurrentAddress = MemModel.BootUpdateBaseAddress
+                SectorSize = MemModel.BootSectorSize
+            End If
+
+            ' For example, STM32F429IIT firmware erases 7 sectors of 0x10000 from 0x8120000, ending
+            ' before 0x8190000.
+            pbProgress.Maximum = NumSectors
+            For X = 1 To NumSectors
+                pbProgress.Value = X
+                lblPercent.Text = CStr(Math.Round(pbProgress.Value / pbProgress.Maximum * 100, 0)) & "%"
+                ' Lets the dialog repaint, since this loop blocks the UI thread.
+                Application.DoEvents()
+                If EraseSectorAtAddress(CurrentAddress) = False Then
+                    MsgBox("Error Erasing Device Memory.")
                     GoTo CloseAndExit
                 End If
+                CurrentAddress += SectorSize
 
-                pbProgress.Increment(BytesToTransfer)
-                lblPercent.Text = CStr(Math.Round((pbProgress.Value / pbProgress.Maximum) * 100, 0)) & "%"
-                Application.DoEvents()
+            Next
 
-                ReadOffset += BytesToTransfer
-                BytesRemaining -= BytesToTransfer
-                LocalOffset += BytesToTransfer
+            'WRITE THE FIRMWARE TO FLASH
+            lblMsg.Text = "Transferring Data..."
+            lblPercent.Text = "0%"
+            pbProgress.Value = 0
+            ' The bar is scaled to the header's total byte count and advanced by each chunk sent.
+            pbProgress.Maximum = FWFileAtts.TotalBytes
+            Application.DoEvents()
 
-            End While
+            Dim FwData As Byte()
+            Dim ReadOffset As UInt32 = 0
+            Do
+                FwData = ReadDataSegment(fSource, ReadOffset)
 
-        Loop
+                If FWFileAtts.CodeType = 0 Then
+                    ' Shift the segment's file address into the update region. For STM32F429IIT
+                    ' firmware, 0x8120000 - 0x8020000 = 0x100000, so a segment at 0x8020000 is written
+                    ' at 0x8120000.
+                    ReadOffset += (MemModel.FWUpdateBaseAddress - MemModel.FWBaseAddress)
+                ElseIf FWFileAtts.CodeType = 1 Then
+                    ReadOffset += (MemModel.BootUpdateBaseAddress - MemModel.BootBaseAddress)
+                End If
 
-        'WRITE THE RESET VECTOR
-        'READ THE FIRST PAGE AND REPLACE THE CORRECT REGISTER VALUES
-        'THEN ERASE THE SECTOR
-        Dim FwReset(15) As Byte
-        ' Read the first 16 bytes before erasing, because the erase clears them and they are
-        ' written back afterwards.
-        If ReadBytes(MemModel.StartSectorAddress, 16, FwReset, 0) = False Then
-            MsgBox("Error communicating with device.")
-            GoTo CloseAndExit
-        End If
+                If IsNothing(FwData) = True Then Exit Do
 
-        If EraseSectorAtAddress(MemModel.StartSectorAddress) = False Then
-            MsgBox("Error communicating with device.")
-            GoTo CloseAndExit
-        End If
+                Dim BytesRemaining As UInt32 = FwData.Length
+                Dim LocalOffset As UInt32 = 0
+                ' Data is sent in 32-byte chunks, and the last chunk carries the remainder. For
+                ' example, 70 bytes go out as 32, 32 and 6.
+                Dim BytesToTransfer As Byte = 32
 
-        Dim ResetAddress As Byte()
-        ResetAddress = BitConverter.GetBytes(FWFileAtts.CodeLaunchAddress)
-        ' Only bytes 8 to 11 of the 16 read back are replaced, with the launch address in host
-        ' byte order. The other 12 bytes are rewritten unchanged.
-        Array.Copy(ResetAddress, 0, FwReset, 8, 4)
+                While BytesRemaining > 0
+                    If BytesRemaining < 32 Then
+                        BytesToTransfer = BytesRemaining
+                    End If
 
-        If WriteBytes(MemModel.StartSectorAddress, 16, FwReset, 0) = False Then
-            MsgBox("Error programming jump code.")
-            GoTo CloseAndExit
-        End If
+                    Dim Chunk(BytesToTransfer - 1) As Byte
+                    Array.Copy(FwData, LocalOffset, Chunk, 0, BytesToTransfer)
+                    If WriteBytes(ReadOffset, BytesToTransfer, Chunk, 0) = False Then
+                        MsgBox("Error transferring data.")
+                        GoTo CloseAndExit
+                    End If
 
-        Dim vStr As String = ""
-        Try
-            ' A missing or failed reply only shows a message. The function still reports success.
-            If SendCommandStringWithReply("RST" & vbCr, vStr) = False Then
+                    pbProgress.Increment(BytesToTransfer)
+                    lblPercent.Text = CStr(Math.Round((pbProgress.Value / pbProgress.Maximum) * 100, 0)) & "%"
+                    Application.DoEvents()
+
+                    ReadOffset += BytesToTransfer
+                    BytesRemaining -= BytesToTransfer
+                    LocalOffset += BytesToTransfer
+
+                End While
+
+            Loop
+
+            'WRITE THE RESET VECTOR
+            'READ THE FIRST PAGE AND REPLACE THE CORRECT REGISTER VALUES
+            'THEN ERASE THE SECTOR
+            Dim FwReset(15) As Byte
+            ' Read the first 16 bytes before erasing, because the erase clears them and they are
+            ' written back afterwards.
+            If ReadBytes(MemModel.StartSectorAddress, 16, FwReset, 0) = False Then
                 MsgBox("Error communicating with device.")
+                GoTo CloseAndExit
             End If
-        Catch ex As Exception
-            MsgBox("Error restarting device, please power cycle device.")
-        End Try
 
-        Try
-            SP.Close()
-        Catch ex As Exception
-        End Try
+            If EraseSectorAtAddress(MemModel.StartSectorAddress) = False Then
+                MsgBox("Error communicating with device.")
+                GoTo CloseAndExit
+            End If
 
-        MsgBox("Update complete.")
-        fSource.Close()
-        Return True
+            Dim ResetAddress As Byte()
+            ResetAddress = BitConverter.GetBytes(FWFileAtts.CodeLaunchAddress)
+            ' Only bytes 8 to 11 of the 16 read back are replaced, with the launch address in host
+            ' byte order. The other 12 bytes are rewritten unchanged.
+            Array.Copy(ResetAddress, 0, FwReset, 8, 4)
+
+            If WriteBytes(MemModel.StartSectorAddress, 16, FwReset, 0) = False Then
+                MsgBox("Error programming jump code.")
+                GoTo CloseAndExit
+            End If
+
+            Dim vStr As String = ""
+            Try
+                ' A missing or failed reply only shows a message. The function still reports success.
+                If SendCommandStringWithReply("RST" & vbCr, vStr) = False Then
+                    MsgBox("Error communicating with device.")
+                End If
+            Catch ex As Exception
+                MsgBox("Error restarting device, please power cycle device.")
+            End Try
+
+            Try
+                SP.Close()
+            Catch ex As Exception
+            End Try
+
+            MsgBox("Update complete.")
+            fSource.Close()
+            Return True
         Finally
             Try
                 If IsNothing(fSource) = False Then fSource.Close()

@@ -152,20 +152,20 @@ Public Class frmGallery
         End If
         Try
             Using fl As New IO.StreamWriter(FilePath)
-            For Each Collection As strCollectionData In CollectionDataList
-                ' Collections without files are not written, so they disappear on the next load.
-                ' The output format is the one ProcessCollectionData reads back.
-                If Collection.CollectionFilePath.Count > 0 Then
-                    fl.WriteLine("<COLLECTION>")
-                    fl.WriteLine("NAME=" & Collection.CollectionName)
-                    fl.WriteLine("PREVIEW=" & Collection.CollectionPreviewPath)
-                    For Each s As String In Collection.CollectionFilePath
-                        fl.WriteLine("FILE=" & s)
-                    Next
-                    fl.WriteLine("</COLLECTION>")
-                End If
-            Next
-            fl.Close()
+                For Each Collection As strCollectionData In CollectionDataList
+                    ' Collections without files are not written, so they disappear on the next load.
+                    ' The output format is the one ProcessCollectionData reads back.
+                    If Collection.CollectionFilePath.Count > 0 Then
+                        fl.WriteLine("<COLLECTION>")
+                        fl.WriteLine("NAME=" & Collection.CollectionName)
+                        fl.WriteLine("PREVIEW=" & Collection.CollectionPreviewPath)
+                        For Each s As String In Collection.CollectionFilePath
+                            fl.WriteLine("FILE=" & s)
+                        Next
+                        fl.WriteLine("</COLLECTION>")
+                    End If
+                Next
+                fl.Close()
             End Using
             Return True
         Catch ex As Exception

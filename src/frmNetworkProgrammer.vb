@@ -708,42 +708,42 @@ Finished:
         ' Reads and loads project data from newfilename
         Try
             Using sr As New System.IO.StreamReader(newfilename)
-            Dim RX As String
-            Dim index As Integer
+                Dim RX As String
+                Dim index As Integer
 
-            ' Loading replaces the current list rather than merging with it.
-            ProgramList.Clear()
+                ' Loading replaces the current list rather than merging with it.
+                ProgramList.Clear()
 
-            While Not sr.EndOfStream
-                RX = sr.ReadLine
-                Dim newItem As New structNetworkDevices
+                While Not sr.EndOfStream
+                    RX = sr.ReadLine
+                    Dim newItem As New structNetworkDevices
 
-                ' Extract IPAddress
-                index = InStr(RX, "|")
-                ' A line missing a separator makes Mid throw. The catch reports it, and rows read
-                ' before that line stay, because the list was already cleared.
-                newItem.IP = Mid(RX, 1, index - 1)
-                RX = Mid(RX, index + 1)
+                    ' Extract IPAddress
+                    index = InStr(RX, "|")
+                    ' A line missing a separator makes Mid throw. The catch reports it, and rows read
+                    ' before that line stay, because the list was already cleared.
+                    newItem.IP = Mid(RX, 1, index - 1)
+                    RX = Mid(RX, index + 1)
 
-                ' Extract Product Name
-                index = InStr(RX, "|")
-                newItem.ProductName = Mid(RX, 1, index - 1)
-                RX = Mid(RX, index + 1)
+                    ' Extract Product Name
+                    index = InStr(RX, "|")
+                    newItem.ProductName = Mid(RX, 1, index - 1)
+                    RX = Mid(RX, index + 1)
 
-                ' Extract Name
-                index = InStr(RX, "|")
-                newItem.DeviceLabel = Mid(RX, 1, index - 1)
-                RX = Mid(RX, index + 1)
+                    ' Extract Name
+                    index = InStr(RX, "|")
+                    newItem.DeviceLabel = Mid(RX, 1, index - 1)
+                    RX = Mid(RX, index + 1)
 
-                ' Extract Firmware
-                newItem.FirmwareVersion = Mid(RX, 2)
-                ' set remainder as firmware 
+                    ' Extract Firmware
+                    newItem.FirmwareVersion = Mid(RX, 2)
+                    ' set remainder as firmware 
 
-                newItem.ProductCode = GetProductID(newItem.ProductName)
-                ProgramList.Add(newItem)
-            End While
+                    newItem.ProductCode = GetProductID(newItem.ProductName)
+                    ProgramList.Add(newItem)
+                End While
 
-            sr.Close()
+                sr.Close()
             End Using
 
             ListFilename = newfilename

@@ -328,34 +328,34 @@ Partial Public Class frmTouchscreen
 		End If
 		SW = File.OpenWrite(fn)
 		Try
-		'the first data MUST be the Model type
-		ds = TSSystem.EncodeModelHeader(TSModel)
-		SW.Write(ds.Header, 0, 10)
-		'the second data MUST be the system settings data
-		Dim SystemSettingsChunk As List(Of clsTSDataFileEntry) = EncodeSystemSettings()
-		WriteChunk(SW, SystemSettingsChunk)
-		'the third must be the system objects
-		Dim SystemObjectsChunk As List(Of clsTSDataFileEntry) = EncodeSystemObjects(SystemObjects)
-		WriteChunk(SW, SystemObjectsChunk)
-		'and the fourth must be the network settings data
-		Dim NetworkConfigChunk As List(Of clsTSDataFileEntry) = TSSystem.EncodeNetworkSettings()
-		WriteChunk(SW, NetworkConfigChunk)
-		'and the fifth must be the page data
-		Dim PagesChunk As List(Of clsTSDataFileEntry) = EncodePageObjects(Pages)
-		WriteChunk(SW, PagesChunk)
-		'and the sixth must be the script data
-		RemoveEmptyScripts()
-		WriteChunk(SW, Scripts)
-		'get the used images
-		CreateUsedImageList(Pages, Images, UsedImages)
+			'the first data MUST be the Model type
+			ds = TSSystem.EncodeModelHeader(TSModel)
+			SW.Write(ds.Header, 0, 10)
+			'the second data MUST be the system settings data
+			Dim SystemSettingsChunk As List(Of clsTSDataFileEntry) = EncodeSystemSettings()
+			WriteChunk(SW, SystemSettingsChunk)
+			'the third must be the system objects
+			Dim SystemObjectsChunk As List(Of clsTSDataFileEntry) = EncodeSystemObjects(SystemObjects)
+			WriteChunk(SW, SystemObjectsChunk)
+			'and the fourth must be the network settings data
+			Dim NetworkConfigChunk As List(Of clsTSDataFileEntry) = TSSystem.EncodeNetworkSettings()
+			WriteChunk(SW, NetworkConfigChunk)
+			'and the fifth must be the page data
+			Dim PagesChunk As List(Of clsTSDataFileEntry) = EncodePageObjects(Pages)
+			WriteChunk(SW, PagesChunk)
+			'and the sixth must be the script data
+			RemoveEmptyScripts()
+			WriteChunk(SW, Scripts)
+			'get the used images
+			CreateUsedImageList(Pages, Images, UsedImages)
 
-		'and the seventh must be the image data
-		Dim ImagesChunk As List(Of clsTSDataFileEntry) = EncodeImages(UsedImages, Images)
-		WriteChunk(SW, ImagesChunk)
+			'and the seventh must be the image data
+			Dim ImagesChunk As List(Of clsTSDataFileEntry) = EncodeImages(UsedImages, Images)
+			WriteChunk(SW, ImagesChunk)
 
-		TSFileName = Mid(fn, InStrRev(fn, "\") + 1)
-		TSFilePath = fn
-		Me.Text = TSFileName
+			TSFileName = Mid(fn, InStrRev(fn, "\") + 1)
+			TSFilePath = fn
+			Me.Text = TSFileName
 		Finally
 			SW.Close()
 		End Try
