@@ -201,12 +201,7 @@ Public Class frmGallery
                 grpPreviewSingle.Visible = True
                 pbLocalSingle.Image = Nothing
                 If tvwLocalObjectName.Nodes.Count = 1 Then
-                    For Each f As String In IO.Directory.GetFiles(Mid(tvwLocalObjectName.Nodes(0).Name, 4))
-                        If f.Contains("480x272") Then
-                            pbLocalSingle.Image = LoadImageWithLimits(f, 480, 272)
-                            Exit For
-                        End If
-                    Next
+                    LoadBackgroundImage(Mid(tvwLocalObjectName.Nodes(0).Name, 4))
                 End If
             Case "Bars"
                 GetLocalFileList(GraphicsFolder & "\Bars\", "BR")
@@ -331,15 +326,7 @@ Public Class frmGallery
 
         Select Case ImageType
             Case "BG"
-                Dim files() As String = IO.Directory.GetFiles(Folder)
-                For Each f As String In files
-                    ' A background folder is previewed by the first file whose name contains
-                    ' "480x272".
-                    If f.Contains("480x272") Then
-                        pbLocalSingle.Image = LoadImageWithLimits(f, 480, 272)
-                        Exit Sub
-                    End If
-                Next
+                LoadBackgroundImage(Folder)
             Case "BR"
                 LoadBarImage(Folder)
             Case "BT"
@@ -387,6 +374,17 @@ Public Class frmGallery
             Return Nothing
         End Try
     End Function
+    Public Sub LoadBackgroundImage(imagefolder As String)
+        Dim files() As String = IO.Directory.GetFiles(imagefolder)
+        For Each f As String In files
+            ' A background folder is previewed by the first file whose name contains
+            ' "480x272".
+            If f.Contains("480x272") Then
+                pbLocalSingle.Image = LoadImageWithLimits(f, 480, 272)
+                Exit Sub
+            End If
+        Next
+    End Sub
     Public Sub LoadBarImage(imagefolder As String)
         If Not IO.Directory.Exists(imagefolder) Then
             Exit Sub
