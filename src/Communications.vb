@@ -454,7 +454,11 @@ ClosePortEnd:
     End Function
     Public Function TCPDisconnect(index As Integer) As Boolean
         Try
-            If TCPc(index).Connected = False Then Return False
+            If TCPc(index).Connected = False Then
+                ' Closed by the device: the client is still released, so TCPConnect builds a new one.
+                TCPc(index).Close()
+                Return False
+            End If
             TCPc(index).Close()
             ' Clearing the slot makes TCPConnect build a fresh client there next time.
             TCPc(index) = Nothing

@@ -45,6 +45,16 @@ Public Class NetworkTests
             TCPDisconnect(Socket)
             Assert.Equal(Image, Uploaded.Take(Image.Length))
             Assert.All(Uploaded.Skip(Image.Length), Sub(b) Assert.Equal(&HFF, b))
+
+            ' A device that ends the connection itself: after the disconnect, the next connect gets through.
+            Dim Closing As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 55556)
+            Closing.Start()
+            Socket = TCPConnect("127.0.0.1", 55556)
+            Closing.AcceptTcpClient().Close()
+            Closing.Stop()
+            WaitUntil(Function() Not TCPSend(Socket, {0}, 0, 1), 20)
+            TCPDisconnect(Socket)
+            Assert.NotEqual(-1, TCPConnect("127.0.0.1", 55555))
         Finally
             Device.Stop()
         End Try
