@@ -612,14 +612,16 @@ Public Class frmRSM4
             Exit Sub
         End If
 
-        'Read data and fill the buffer until a CR is received.
+        'Read data and fill the buffer until the CR that ends a message is received.
         For i = 1 To count
             Dim b As Byte
             b = CByte(Serial1.ReadByte())
             RxBuffer(RxBufferIndex).Add(b)
-            If b = 13 Then
+            If b = 13 And IsMessageEnd(RxBufferIndex) Then
                 'Add index to be processed in the timer
-                RxIndexToProcess.Add(CByte(RxBufferIndex))
+                SyncLock RxIndexToProcess
+                    RxIndexToProcess.Add(CByte(RxBufferIndex))
+                End SyncLock
                 'Increment the buffer index
                 RxBufferIndex = RxBufferIndex + 1
                 ' Wraps on reaching 99, so slots 0 to 98 are used in rotation; the next slot is
@@ -788,10 +790,31 @@ Public Class frmRSM4
                     Next i
                     DisplayPreset(CurrentPreset)
             End Select
-            RxIndexToProcess.RemoveAt(0)
+            SyncLock RxIndexToProcess
+                RxIndexToProcess.RemoveAt(0)
+            End SyncLock
         End While
 
     End Sub
+
+    ''' <summary>
+    ''' Whether a CR ends the message in a slot. PRT, PTV and MSW replies carry binary bytes that
+    ''' can be 13, so only a CR at their full length (28, 8 and 44 bytes, CR included) ends them.
+    ''' </summary>
+    Private Function IsMessageEnd(index As Integer) As Boolean
+        If RxBuffer(index).Count < 3 Then
+            Return True
+        End If
+        Select Case GetCommandIndex(index)
+            Case 4
+                Return RxBuffer(index).Count >= 28
+            Case 5
+                Return RxBuffer(index).Count >= 8
+            Case 6
+                Return RxBuffer(index).Count >= 44
+        End Select
+        Return True
+    End Function
 
     ''' <summary>
     ''' Returns 1 to 6 for RXD, TXD, PST, PRT, PTV and MSW from the first three bytes of the
