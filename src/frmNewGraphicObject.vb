@@ -268,7 +268,8 @@ Public Class frmNewGraphicObject
         If FilePath = "" Then Return Nothing
         Dim NewBitmap As Bitmap
         Dim NewFileStream As New IO.FileStream(FilePath, IO.FileMode.Open, IO.FileAccess.Read)
-        NewBitmap = Image.FromStream(NewFileStream)
+        ' A copy, as the stream is closed here.
+        NewBitmap = New Bitmap(Image.FromStream(NewFileStream))
         NewFileStream.Close()
         Return NewBitmap
     End Function
@@ -308,14 +309,14 @@ Public Class frmNewGraphicObject
                 Dim NewFolder As String = GraphicsFolder & "\Indicators\Created\" & txtObjectName.Text
                 If IO.Directory.Exists(NewFolder) Then GoTo CancelCreation
                 IO.Directory.CreateDirectory(NewFolder)
-                IO.File.Copy(SourceFile(0), NewFolder & "\on" & Mid(SourceFile(0), InStrRev(SourceFile(0), ".")))
-                IO.File.Copy(SourceFile(1), NewFolder & "\off" & Mid(SourceFile(1), InStrRev(SourceFile(1), ".")))
+                IO.File.Copy(SourceFile(0), NewFolder & "\off" & Mid(SourceFile(0), InStrRev(SourceFile(0), ".")))
+                IO.File.Copy(SourceFile(1), NewFolder & "\on" & Mid(SourceFile(1), InStrRev(SourceFile(1), ".")))
             Case "Switch"
                 Dim NewFolder As String = GraphicsFolder & "\Switches\Created\" & txtObjectName.Text
                 If IO.Directory.Exists(NewFolder) Then GoTo CancelCreation
                 IO.Directory.CreateDirectory(NewFolder)
-                IO.File.Copy(SourceFile(0), NewFolder & "\on" & Mid(SourceFile(0), InStrRev(SourceFile(0), ".")))
-                IO.File.Copy(SourceFile(1), NewFolder & "\off" & Mid(SourceFile(1), InStrRev(SourceFile(1), ".")))
+                IO.File.Copy(SourceFile(0), NewFolder & "\off" & Mid(SourceFile(0), InStrRev(SourceFile(0), ".")))
+                IO.File.Copy(SourceFile(1), NewFolder & "\on" & Mid(SourceFile(1), InStrRev(SourceFile(1), ".")))
             Case "Slider"
                 Dim NewFolder As String = GraphicsFolder & "\Sliders\Created\" & txtObjectName.Text
                 If IO.Directory.Exists(NewFolder) Then GoTo CancelCreation

@@ -35,11 +35,12 @@ Module mdTSImageHandlers
             'Add the image to the list
             Dim fs As New FileStream(FilePath, FileMode.Open, FileAccess.Read)
             Dim tmpBitmap As Bitmap = CType(Bitmap.FromStream(fs), Bitmap)
-            fs.Close()
 
             'Create a new image struct
             Struct = New TSImageStruct
             Struct.Image = New Bitmap(CType(tmpBitmap, Image))
+            ' Closed only now: a JPEG or GIF is read from the stream when it is copied.
+            fs.Close()
             ' At 96 dpi, DrawImage calls without a size draw at the pixel size, as the slider in
             ' MakeBarImage does.
             Struct.Image.SetResolution(96, 96)
@@ -716,7 +717,6 @@ NextSearch:
         Try
             Dim fs As New FileStream(SourceFile, FileMode.Open, FileAccess.Read)
             Dim vImage As Bitmap = CType(Bitmap.FromStream(fs), Bitmap)
-            fs.Close()
             Dim vOutputImage As Bitmap
             Dim vGraphics As Graphics
 
@@ -724,7 +724,8 @@ NextSearch:
             vOutputImage = New Bitmap(480, 272)
             vGraphics = Graphics.FromImage(vOutputImage)
             vGraphics.DrawImage(vImage, 0, 0, 480, 272)
-            vOutputImage.Save(DestinationFolder & "\480x272.png", Imaging.ImageFormat.Png)
+            fs.Close()
+            vOutputImage.Save((DestinationFolder & "\480x272.png").Replace("\", "/"), Imaging.ImageFormat.Png)
 
             'Create the background that is used in the runtime
             Dim VOut2 As Bitmap = New Bitmap(320, 240)
@@ -732,7 +733,7 @@ NextSearch:
             ' The designer image is cropped, not rescaled, to its centre 320x240: (480-320)/2 = 80
             ' and (272-240)/2 = 16.
             vGraphics.DrawImage(vOutputImage, New Rectangle(0, 0, 320, 240), New Rectangle(80, 16, 320, 240), GraphicsUnit.Pixel)
-            VOut2.Save(DestinationFolder & "\320x240.png", Imaging.ImageFormat.Png)
+            VOut2.Save((DestinationFolder & "\320x240.png").Replace("\", "/"), Imaging.ImageFormat.Png)
 
         Catch ex As Exception
             Return False

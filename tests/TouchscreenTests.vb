@@ -105,6 +105,45 @@ Public Class TouchscreenTests
     End Sub
 
     <Fact>
+    Public Sub NewGraphicObjectsAreStoredAsLabelled()
+        ' Hex digits only, so no folder name holds "on" or "off".
+        Dim Graphics As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Graphics)
+        Dim Picked As New List(Of String)
+        For Each Shade As Color In {Color.Red, Color.Lime}
+            Picked.Add(Path.Combine(Graphics, Shade.Name & ".png"))
+            Using Image As New Bitmap(40, 40)
+                Drawing.Graphics.FromImage(Image).Clear(Shade)
+                Image.Save(Picked.Last, Imaging.ImageFormat.Png)
+            End Using
+        Next
+        For Each Kind As String In {"Background", "Indicator", "Switch"}
+            Dim NewObject As New frmNewGraphicObject With {.GraphicsFolder = Graphics}
+            NewObject.Show()
+            NewObject.cboObjectType.Text = Kind
+            NewObject.txtObjectName.Text = "Lamp"
+            ' Slot 1 is the background or the Off image, slot 2 the On image.
+            AnswerDialogs(Sub() NewObject.btnSelectImage1.PerformClick(), Picked(0) & "|Open")
+            If Kind <> "Background" Then AnswerDialogs(Sub() NewObject.btnSelectImage2.PerformClick(), Picked(1) & "|Open")
+            NewObject.btnOk.PerformClick()
+            If Kind = "Background" Then
+                Assert.True(File.Exists(Path.Combine(Graphics, "Backgrounds", "Lamp", "480x272.png")))
+            Else
+                Dim Touchscreen As New frmTouchscreen With {.TSModel = "TS43"}
+                Touchscreen.Show()
+                PlaceNextObject(Touchscreen)
+                If Kind = "Indicator" Then
+                    Touchscreen.AddIndicatorToPage(1, Graphics & "\Indicators\Created\Lamp")
+                Else
+                    Touchscreen.AddSwitchToPage(1, Graphics & "\Switches\Created\Lamp")
+                End If
+                ' Placed objects start off.
+                Assert.Equal(Color.Red.ToArgb, CType(Touchscreen.Picture1.Image, Bitmap).GetPixel(113, 117).ToArgb)
+            End If
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ManualAddressWithoutGatewaySavesAndReopens()
         Dim Touchscreen As frmTouchscreen = NewProjectWithButton("TS43")
         Touchscreen.btnNetworkSettings.PerformClick()
