@@ -617,7 +617,7 @@ Public Class frmRSM4
             Dim b As Byte
             b = CByte(Serial1.ReadByte())
             RxBuffer(RxBufferIndex).Add(b)
-            If b = 13 And IsMessageEnd(RxBufferIndex) Then
+            If b = 13 AndAlso IsMessageEnd(RxBufferIndex) Then
                 'Add index to be processed in the timer
                 SyncLock RxIndexToProcess
                     RxIndexToProcess.Add(CByte(RxBufferIndex))
